@@ -1,0 +1,5 @@
+Public Class ShowInSwaggerAttribute
+    Inherits Attribute
+
+
+End Class
