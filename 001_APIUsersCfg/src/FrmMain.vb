@@ -26,8 +26,8 @@ Public Class FrmMain
     Private bolR As Boolean
     Private Sub FrmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
-        CurrentDir = Path.GetDirectoryName(Assembly.GetExecutingAssembly().CodeBase)
-        CurrentDir = New Uri(CurrentDir).LocalPath
+        CurrentDir = New Uri(Assembly.GetExecutingAssembly().CodeBase).LocalPath
+        CurrentDir = Path.GetDirectoryName(CurrentDir)
         CurrentDirApi = CurrentDir
         Directory.CreateDirectory(mPathWEBAPI & "Cfg")
         Call GrpWebCfgEnabled(False)
@@ -1226,9 +1226,11 @@ select last_insert_rowid();"
         Call ReadJWTParameters()
 
 
-        Dim jsonCfgString As String = File.ReadAllText(mStrJWTParametersFile)
+        If bolJWTConfigFile Then
+            Dim jsonCfgString As String = File.ReadAllText(mStrJWTParametersFile)
 
-        JwtCfgData = JsonConvert.DeserializeObject(Of JWT_Data)(jsonCfgString)
+            JwtCfgData = JsonConvert.DeserializeObject(Of JWT_Data)(jsonCfgString)
+        End If
 
         JWT_SQLITE_PASSWORD = JwtCfgData.JWT_SQLITE_PASSWORD
         JWT_AUDIENCE_TOKEN = JwtCfgData.JWT_AUDIENCE_TOKEN
