@@ -440,8 +440,8 @@ Public Class FrmMain
                 cmd.Parameters("@bol").Value = mBolDebugWebApi
                 cmd.Parameters.Add("@auth", DbType.Int32)
                 cmd.Parameters("@auth").Value = mBolAuthUsers
-                cmd.Parameters.Add("@debuglog", DbType.Int32)
-                cmd.Parameters("@debuglog").Value = mBolDebugLog
+                cmd.Parameters.Add("@debugLog", DbType.Int32)
+                cmd.Parameters("@debugLog").Value = mBolDebugLog
                 cmd.ExecuteNonQuery()
 
                 ' se cierra conexion
