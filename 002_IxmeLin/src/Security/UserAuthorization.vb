@@ -48,7 +48,7 @@ Namespace Security
         End Sub
 
         Public Overrides Sub OnAuthorization(actionContext As System.Web.Http.Controllers.HttpActionContext)
-            If mBolDebugLog = False Then
+            If mBolDebugWebApi = False Then
                 'Everything OK (if is authenticated add record to CardexTokens)
                 If IsAuthorized(actionContext) = True Then
                     Dim strToken As String = String.Empty
