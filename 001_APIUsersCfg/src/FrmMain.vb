@@ -1150,6 +1150,8 @@ select last_insert_rowid();"
     Private Sub ChkAccessControl_CheckedChanged(sender As Object, e As EventArgs) Handles ChkAccessControl.CheckedChanged
 
         Dim cmd = New SQLiteCommand()
+        ' As in ChkSwagModels_CheckedChanged, nothing is written while ReadJWTSQLiteCfg loads.
+        If Not bolR Then Return
 
         Try
             Dim sqlQuery As String
@@ -1209,6 +1211,9 @@ select last_insert_rowid();"
         strSQLiteConnString = "Data Source=" & mStrSQLiteDBFile & ";Version=3;New=False;Compress=True;"
         mStrSQLiteConnString = strSQLiteConnString
 
+        ' bolR is cleared before the Swagger panel is cleared, so that unchecking its two check
+        ' boxes does not write over swagAuth and swagModel in params.
+        bolR = False
         Call Clrdata(GrpBoxUsers.Controls)
         Call Clrdata(GrpSwaggerUsers.Controls)
         Call Clrdata(GrpBoxSwagger.Controls)
@@ -1264,18 +1269,16 @@ select last_insert_rowid();"
         TxbSwaggerTokenUrl.Text = mStrSwaggerTokenUrl
 
 
-        ' This handler has no bolR guard. Setting Checked here can raise
-        ' ChkAccessControl_CheckedChanged, which writes swagAuth back to params.
+        ' bolR is False here, so ChkAccessControl_CheckedChanged does not write swagAuth back.
         ChkAccessControl.Checked = mBolSwagAuth
 
         ChkDebug.Checked = mBolDebugWebApi
         ChkUsers.Checked = mBolAuthUsers
         ChkDebugLog.Checked = mBolDebugLog
 
-        ' bolR is cleared while ChkSwagModels is set from the loaded value, so its CheckedChanged
+        ' bolR stays False while ChkSwagModels is set from the loaded value, so its CheckedChanged
         ' handler does not write that value back to params; it is set again afterwards so later
         ' user clicks are saved.
-        bolR = False
 
         If mIntSwagModel = 1 Then
             ChkSwagModels.Checked = True

@@ -9,7 +9,7 @@ Imports Newtonsoft.Json
 Public Module WebApi_VarsSubsFunc
 
     ' Paths: mPathWEBAPI ends with a separator; the admin tool replaces it with the API folder.
-    Public mPathWEBAPI As String = AppDomain.CurrentDomain.BaseDirectory
+    Public mPathWEBAPI As String = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c, "\"c) & Path.DirectorySeparatorChar
     Public CurrentDirApi As String
     Public mStrSQLiteDBFileName As String = "WebApi.db"
     Public mStrSQLiteDBFile As String = mPathWEBAPI & "Data\" & mStrSQLiteDBFileName
