@@ -1,0 +1,216 @@
+Imports System.Security.Claims
+Imports System.Web
+Imports System.Web.Hosting
+Imports System.Web.Http.Description
+Imports Swagger.Net
+
+Public Class WebApiTests
+
+    ' Job 1: the API refuses to start without JWT_Parameters.json and reads it and params otherwise.
+    <Fact>
+    Sub StartRefusesWithoutJwtParametersAndReadsThemOtherwise()
+        Dim host As New ApiHost(writeJwt:=False)
+        Dim ex = Assert.Throws(Of Exception)(Sub() WebApiConfig.Register(New HttpConfiguration()))
+        Assert.Contains("JWT_Parameters.json Error!!", ex.Message)
+
+        host = New ApiHost()
+        host.Exec("UPDATE params SET userAuth = 1, swagModel = 1, SwaggerTitle = @p0", "Mi API")
+        Dim config As New HttpConfiguration()
+        WebApiConfig.Register(config)
+        Assert.Equal(ApiHost.Jwt.JWT_SECRET_KEY, mStrSecretKey)
+        Assert.Equal("https://localhost", mStrIssuerURL)
+        Assert.Equal(5, mIntMinutes)
+        Assert.True(mBolAuthUsers)
+        Assert.Equal(1, mIntSwagModel)
+        Assert.Equal("Mi API", mStrSwaggerTitle)
+        Assert.NotNull(config.Routes("DefaultApi"))
+    End Sub
+
+    ' Job 2: POST /order answers and logs the signature, the request and the answer.
+    <Fact>
+    Sub OrderAnswersAndLogs()
+        Dim host As New ApiHost()
+        host.Start()
+        Dim r = host.Send("POST", "/order", """tienda 7""", headers:=New Dictionary(Of String, String) From {{"Rappi-Signature", "sig-1"}})
+        Assert.Equal(200, r.Status)
+        Assert.Equal("{""status"":""OK"",""description"":""Tienda prendida tienda 7""}", r.Body)
+        Assert.Equal("{""status"":""OK"",""description"":""Tienda prendida ""}", host.Send("POST", "/order", "").Body)
+        log4net.LogManager.Shutdown()
+        Dim log = File.ReadAllText(mPathAppDocs & "Logs\WebApi" & mStrLogSuffix & ".log")
+        Assert.Contains("Rappi-Signature: sig-1", log)
+        Assert.Contains("Recibido: ""tienda 7""", log)
+    End Sub
+
+    ' Job 3: a valid bearer token passes and its claims are written to validations.
+    <Fact>
+    Sub ValidTokenPassesAndIsRecorded()
+        Dim host As New ApiHost()
+        host.Start()
+        Dim r = host.Send("GET", "/t/admins", bearer:=ApiHost.Token("admins"))
+        Assert.Equal(200, r.Status)
+        Dim row = host.Query("SELECT * FROM validations").Rows(0)
+        Assert.Equal(202L, row("status"))
+        Assert.Equal("juan", row("username"))
+        Assert.Equal("j-1", row("jti"))
+        Assert.Equal("/t/admins", row("requestUri"))
+        Assert.True(CDate(row("exp_date")) > DateTime.UtcNow)
+        Assert.Equal("juan", mStrTokenUserName)
+    End Sub
+
+    <Fact>
+    Sub MissingExpiredOrForeignTokensGet401()
+        Dim host As New ApiHost()
+        host.Start()
+        For Each bearer In {Nothing, ApiHost.Token("admins", -120), ApiHost.Token("admins", secret:=GenerateRandomBytesToHex(64))}
+            Dim r = host.Send("GET", "/t/admins", bearer:=bearer)
+            Assert.Equal(401, r.Status)
+            Assert.Equal("{""Message"":""Authorization has been denied for this request.""}", r.Body)
+        Next
+        Assert.Equal(3, host.Query("SELECT * FROM validations WHERE status = 401").Rows.Count)
+        Assert.Equal(401, host.Send("GET", "/t/signed").Status)
+    End Sub
+
+    <Fact>
+    Sub CallerOutsideTheRolesGets403()
+        Dim host As New ApiHost()
+        host.Start()
+        Dim r = host.Send("GET", "/t/admins", bearer:=ApiHost.Token("users"))
+        Assert.Equal(403, r.Status)
+        Assert.Contains("does not have permission", r.Body)
+        Assert.Equal(403L, host.Query("SELECT status FROM validations").Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Sub DebugModeLetsEveryCallThroughButDebugLogDoesNot()
+        Dim host As New ApiHost()
+        host.Exec("UPDATE params SET debugLog = 1")
+        host.Start()
+        Assert.Equal(401, host.Send("GET", "/t/admins").Status)
+
+        host.Exec("UPDATE params SET debug = 1, debugLog = 0")
+        Assert.Equal(200, host.Send("GET", "/t/signed").Status)
+        Assert.Equal(200, host.Send("GET", "/t/admins").Status)
+        Assert.Equal("DEBUG MODE", host.Query("SELECT token FROM validations ORDER BY id DESC").Rows(0)(0))
+    End Sub
+
+    ' Job 4: ValidateUser's branches.
+    <Fact>
+    Sub ValidateUserTakesTheTokenOrTheUsersTable()
+        Dim host As New ApiHost()
+        Dim request As New HttpRequestMessage(HttpMethod.Get, "http://localhost/t")
+        request.SetConfiguration(New HttpConfiguration())
+        Dim user As New ClaimsPrincipal(New ClaimsIdentity({New Claim("user", "Ana")}, "Bearer"))
+
+        Dim r = Security.UserAuthorization.ValidateUser(user, request, "g", "ip")
+        Assert.True(r.status)
+        Assert.Equal("Ana", r.user.user)
+
+        host.Exec("INSERT INTO users (username, password, email, role, status, roleid) VALUES (@p0, @p1, @p2, @p3, @p4, @p5)", "ana", "h", "ana@example.com", "users", 1, 2)
+        r = Security.UserAuthorization.ValidateUser(user, request, "g", "ip", auth:=True)
+        Assert.True(r.status)
+        Assert.Equal(2, r.user.roleId)
+        Assert.Equal("ana@example.com", r.user.email)
+
+        host.Exec("UPDATE users SET status = 0")
+        mBolAuthUsers = True
+        r = Security.UserAuthorization.ValidateUser(user, request, "g", "ip")
+        Assert.False(r.status)
+        Assert.Equal(HttpStatusCode.Unauthorized, r.response.StatusCode)
+        Assert.Contains("invalid_grant", r.response.Content.ReadAsStringAsync().Result)
+
+        host.Exec("DROP TABLE users")
+        r = Security.UserAuthorization.ValidateUser(user, request, "g", "ip")
+        Assert.Equal(HttpStatusCode.ServiceUnavailable, r.response.StatusCode)
+        Assert.Contains("sqlite_error", r.response.Content.ReadAsStringAsync().Result)
+
+        r = Security.UserAuthorization.ValidateUser(New ClaimsPrincipal(New ClaimsIdentity()), request, "g", "ip")
+        Assert.Equal("Anonymous", r.user.user)
+        Assert.Equal(999, r.user.userid)
+    End Sub
+
+    ' Job 5: the HTTPS-only attributes refuse plain http.
+    <Fact>
+    Sub HttpsAttributesRefusePlainHttp()
+        Dim host As New ApiHost()
+        host.Start()
+        Dim r = host.Send("GET", "/t/https")
+        Assert.Equal(403, r.Status)
+        Assert.Equal("HTTPS Required for this call", r.Body)
+        Assert.Equal(200, host.Send("GET", "/t/https", scheme:="https").Status)
+        r = host.Send("GET", "/t/validated")
+        Assert.Equal(403, r.Status)
+        Assert.Contains("HTTPS Required for this call.", r.Body)
+    End Sub
+
+    ' Job 6: the Swagger filters on the ApiExplorer of the real configuration.
+    <Fact>
+    Sub SwaggerFiltersKeepMarkedPathsAndMoveTheBasePath()
+        Dim host As New ApiHost()
+        Dim config As New HttpConfiguration()
+        WebApiConfig.Register(config)
+        config.EnsureInitialized()
+        Dim explorer = config.Services.GetApiExplorer()
+        Dim doc As New SwaggerDocument
+        For Each api In explorer.ApiDescriptions
+            doc.paths("/" & api.RelativePathSansQueryString()) = New PathItem
+        Next
+        Assert.Contains("/order", doc.paths.Keys)
+
+        Call New ShowInSwaggerAttributeFilter().Apply(doc, New SchemaRegistry, explorer)
+        Assert.Equal({"/myapi/shown"}, doc.paths.Keys)
+        Call New ChangeBasepathFilter().Apply(doc, New SchemaRegistry, explorer)
+        Assert.Equal("/myapi", doc.basePath)
+        Assert.Equal({"/shown"}, doc.paths.Keys)
+    End Sub
+
+    <Fact>
+    Sub HostAsSeenByOriginalClientFollowsForwardedHeaders()
+        Dim request As New HttpRequestMessage(HttpMethod.Get, "http://internal:8080/x")
+        Assert.Equal("http://internal:8080", ComputeHostAsSeenByOriginalClient(request))
+        request.Headers.Add("X-Forwarded-Host", "api.example.com,proxy")
+        request.Headers.Add("X-Forwarded-Proto", "https,http")
+        request.Headers.Add("X-Forwarded-Port", "443,80")
+        Assert.Equal("https://api.example.com", ComputeHostAsSeenByOriginalClient(request))
+    End Sub
+
+    ' Job 7: the caller's address from X-Forwarded-For or the connection.
+    <Fact>
+    Sub IpAddressComesFromForwardedForOrTheConnection()
+        HttpContext.Current = New HttpContext(New Caller("10.1.2.3", Nothing))
+        Assert.Equal("10.1.2.3", GetIpAddress().Trim)
+        HttpContext.Current = New HttpContext(New Caller("10.1.2.3", "203.0.113.9, 10.0.0.1"))
+        Assert.Equal("203.0.113.9", GetIpAddress().Trim)
+        Assert.Equal("    203.0.113.9", mIpaddr)
+        HttpContext.Current = Nothing
+    End Sub
+
+    Private Class Caller
+        Inherits SimpleWorkerRequest
+        Private ReadOnly remote As String, forwarded As String
+        Sub New(remote As String, forwarded As String)
+            MyBase.New("/", AppDomain.CurrentDomain.BaseDirectory, "x", "", New StringWriter())
+            Me.remote = remote
+            Me.forwarded = forwarded
+        End Sub
+        Public Overrides Function GetRemoteAddress() As String
+            Return remote
+        End Function
+        Public Overrides Function GetUnknownRequestHeader(name As String) As String
+            Return If(name = "X-Forwarded-For", forwarded, Nothing)
+        End Function
+        Public Overrides Function GetUnknownRequestHeaders() As String()()
+            Return If(forwarded Is Nothing, {}, {New String() {"X-Forwarded-For", forwarded}})
+        End Function
+    End Class
+
+    ' Job 8: salted hashes are verified; a wrong password is not.
+    <Fact>
+    Sub SimpleHashVerifiesOnlyTheRightPassword()
+        Dim first = SimpleHash.ComputeHash("123456", "SHA256", Nothing)
+        Assert.NotEqual(first, SimpleHash.ComputeHash("123456", "SHA256", Nothing))
+        Assert.True(SimpleHash.VerifyHash("123456", "sha256", first))
+        Assert.False(SimpleHash.VerifyHash("1234567", "SHA256", first))
+        Assert.False(SimpleHash.VerifyHash("123456", "SHA512", first))
+    End Sub
+
+End Class
