@@ -45,15 +45,13 @@ Namespace Swagger.Net.Annotations
     Public Class SwaggerResponseAttribute
         Inherits Attribute
 
-        Public Sub New(statusCode As HttpStatusCode, Optional description As String = Nothing, Optional type As Type = Nothing)
+        Public Sub New(statusCode As HttpStatusCode, description As String)
             Me.StatusCode = CInt(statusCode)
             Me.Description = description
-            Me.Type = type
         End Sub
 
         Public ReadOnly Property StatusCode As Integer
         Public ReadOnly Property Description As String
-        Public ReadOnly Property Type As Type
     End Class
 
 End Namespace
