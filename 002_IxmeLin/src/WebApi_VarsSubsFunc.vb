@@ -132,20 +132,22 @@ INSERT OR IGNORE INTO params (id) VALUES (@id);"
     ''' Reads the JWT parameters file and the params row. False when the file can't be read.
     ''' </summary>
     Public Function ReadJWTParameters() As Boolean
+        Dim bolRead As Boolean = False
         Try
             Dim data = JsonConvert.DeserializeObject(Of JWT_Data)(File.ReadAllText(mStrJWTParametersFile))
-            If data Is Nothing Then Return False
-            JWT_Paratemers_Data = data
+            If data IsNot Nothing Then
+                JWT_Paratemers_Data = data
+                mStrSQLServer = JWT_Paratemers_Data.JWT_SQL_SERVER
+                mStrDBPassword = JWT_Paratemers_Data.JWT_SQLITE_PASSWORD
+                mStrSecretKey = JWT_Paratemers_Data.JWT_SECRET_KEY
+                mStrIssuerURL = JWT_Paratemers_Data.JWT_ISSUER_TOKEN
+                mStrAudience = JWT_Paratemers_Data.JWT_AUDIENCE_TOKEN
+                mIntMinutes = JWT_Paratemers_Data.JWT_EXPIRE_MINUTES
+                bolRead = True
+            End If
         Catch ex As Exception
             WriteActivityLog("JWT_Parameters.json -- " & ex.Message, enumEventLogEntryType.ErrorEventType)
-            Return False
         End Try
-        mStrSQLServer = JWT_Paratemers_Data.JWT_SQL_SERVER
-        mStrDBPassword = JWT_Paratemers_Data.JWT_SQLITE_PASSWORD
-        mStrSecretKey = JWT_Paratemers_Data.JWT_SECRET_KEY
-        mStrIssuerURL = JWT_Paratemers_Data.JWT_ISSUER_TOKEN
-        mStrAudience = JWT_Paratemers_Data.JWT_AUDIENCE_TOKEN
-        mIntMinutes = JWT_Paratemers_Data.JWT_EXPIRE_MINUTES
 
         Try
             If File.Exists(mStrSQLiteDBFile) Then
@@ -177,7 +179,7 @@ INSERT OR IGNORE INTO params (id) VALUES (@id);"
         Catch ex As Exception
             WriteActivityLog("params -- " & ex.Message, enumEventLogEntryType.ErrorEventType)
         End Try
-        Return True
+        Return bolRead
     End Function
 
     ''' <summary>
