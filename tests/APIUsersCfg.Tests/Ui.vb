@@ -1,5 +1,4 @@
 Imports System.Reflection
-Imports System.Data.SQLite
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -58,25 +57,6 @@ Friend Module Ui
         End If
         Return frm
     End Function
-
-    Function Query(sql As String) As DataTable
-        Dim dt As New DataTable
-        Using conn As New SQLiteConnection(WebApi_VarsSubsFunc.mStrSQLiteConnString)
-            Call New SQLiteDataAdapter(sql, conn).Fill(dt)
-        End Using
-        Return dt
-    End Function
-
-    Sub Exec(sql As String, ParamArray values As Object())
-        Using conn As New SQLiteConnection(WebApi_VarsSubsFunc.mStrSQLiteConnString)
-            conn.Open()
-            Dim cmd As New SQLiteCommand(sql, conn)
-            For i = 0 To values.Length - 1
-                cmd.Parameters.AddWithValue("@p" & i, values(i))
-            Next
-            cmd.ExecuteNonQuery()
-        End Using
-    End Sub
 
     ''' <summary>Saves a new API user through the users panel as "Nuevo..." then "Grabar" do.</summary>
     Sub AddUser(frm As FrmMain, name As String, roleIndex As Integer)

@@ -1,6 +1,5 @@
 Imports System.IdentityModel.Tokens.Jwt
 Imports System.Security.Claims
-Imports System.Data.SQLite
 Imports Microsoft.IdentityModel.Tokens
 Imports Newtonsoft.Json
 Imports Owin
@@ -41,25 +40,6 @@ Friend Class ApiHost
         builder.UseWebApi(config)
         app = CType(builder.Build(GetType(Func(Of IDictionary(Of String, Object), Task))), Func(Of IDictionary(Of String, Object), Task))
     End Sub
-
-    Public Sub Exec(sql As String, ParamArray values As Object())
-        Using conn As New SQLiteConnection(mStrSQLiteConnString)
-            conn.Open()
-            Dim cmd As New SQLiteCommand(sql, conn)
-            For i = 0 To values.Length - 1
-                cmd.Parameters.AddWithValue("@p" & i, values(i))
-            Next
-            cmd.ExecuteNonQuery()
-        End Using
-    End Sub
-
-    Public Function Query(sql As String) As DataTable
-        Dim dt As New DataTable
-        Using conn As New SQLiteConnection(mStrSQLiteConnString)
-            Call New SQLiteDataAdapter(sql, conn).Fill(dt)
-        End Using
-        Return dt
-    End Function
 
     Public Shared Function Token(role As String, Optional expires As Integer = 300, Optional secret As String = Nothing) As String
         Dim key As New SymmetricSecurityKey(Text.Encoding.UTF8.GetBytes(If(secret, Jwt.JWT_SECRET_KEY)))

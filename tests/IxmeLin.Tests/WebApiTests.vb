@@ -14,7 +14,7 @@ Public Class WebApiTests
         Assert.Contains("JWT_Parameters.json Error!!", ex.Message)
 
         host = New ApiHost()
-        host.Exec("UPDATE params SET userAuth = 1, swagModel = 1, SwaggerTitle = @p0", "Mi API")
+        Exec("UPDATE params SET userAuth = 1, swagModel = 1, SwaggerTitle = @p0", "Mi API")
         Dim config As New HttpConfiguration()
         WebApiConfig.Register(config)
         Assert.Equal(ApiHost.Jwt.JWT_SECRET_KEY, mStrSecretKey)
@@ -48,7 +48,7 @@ Public Class WebApiTests
         host.Start()
         Dim r = host.Send("GET", "/t/admins", bearer:=ApiHost.Token("admins"))
         Assert.Equal(200, r.Status)
-        Dim row = host.Query("SELECT * FROM validations").Rows(0)
+        Dim row = Query("SELECT * FROM validations").Rows(0)
         Assert.Equal(202L, row("status"))
         Assert.Equal("juan", row("username"))
         Assert.Equal("j-1", row("jti"))
@@ -66,7 +66,7 @@ Public Class WebApiTests
             Assert.Equal(401, r.Status)
             Assert.Equal("{""Message"":""Authorization has been denied for this request.""}", r.Body)
         Next
-        Assert.Equal(3, host.Query("SELECT * FROM validations WHERE status = 401").Rows.Count)
+        Assert.Equal(3, Query("SELECT * FROM validations WHERE status = 401").Rows.Count)
         Assert.Equal(401, host.Send("GET", "/t/signed").Status)
     End Sub
 
@@ -77,20 +77,20 @@ Public Class WebApiTests
         Dim r = host.Send("GET", "/t/admins", bearer:=ApiHost.Token("users"))
         Assert.Equal(403, r.Status)
         Assert.Contains("does not have permission", r.Body)
-        Assert.Equal(403L, host.Query("SELECT status FROM validations").Rows(0)(0))
+        Assert.Equal(403L, Query("SELECT status FROM validations").Rows(0)(0))
     End Sub
 
     <Fact>
     Sub DebugModeLetsEveryCallThroughButDebugLogDoesNot()
         Dim host As New ApiHost()
-        host.Exec("UPDATE params SET debugLog = 1")
+        Exec("UPDATE params SET debugLog = 1")
         host.Start()
         Assert.Equal(401, host.Send("GET", "/t/admins").Status)
 
-        host.Exec("UPDATE params SET debug = 1, debugLog = 0")
+        Exec("UPDATE params SET debug = 1, debugLog = 0")
         Assert.Equal(200, host.Send("GET", "/t/signed").Status)
         Assert.Equal(200, host.Send("GET", "/t/admins").Status)
-        Assert.Equal("DEBUG MODE", host.Query("SELECT token FROM validations ORDER BY id DESC").Rows(0)(0))
+        Assert.Equal("DEBUG MODE", Query("SELECT token FROM validations ORDER BY id DESC").Rows(0)(0))
     End Sub
 
     ' Job 4: ValidateUser's branches.
@@ -105,20 +105,20 @@ Public Class WebApiTests
         Assert.True(r.status)
         Assert.Equal("Ana", r.user.user)
 
-        host.Exec("INSERT INTO users (username, password, email, role, status, roleid) VALUES (@p0, @p1, @p2, @p3, @p4, @p5)", "ana", "h", "ana@example.com", "users", 1, 2)
+        Exec("INSERT INTO users (username, password, email, role, status, roleid) VALUES (@p0, @p1, @p2, @p3, @p4, @p5)", "ana", "h", "ana@example.com", "users", 1, 2)
         r = Security.UserAuthorization.ValidateUser(user, request, "g", "ip", auth:=True)
         Assert.True(r.status)
         Assert.Equal(2, r.user.roleId)
         Assert.Equal("ana@example.com", r.user.email)
 
-        host.Exec("UPDATE users SET status = 0")
+        Exec("UPDATE users SET status = 0")
         mBolAuthUsers = True
         r = Security.UserAuthorization.ValidateUser(user, request, "g", "ip")
         Assert.False(r.status)
         Assert.Equal(HttpStatusCode.Unauthorized, r.response.StatusCode)
         Assert.Contains("invalid_grant", r.response.Content.ReadAsStringAsync().Result)
 
-        host.Exec("DROP TABLE users")
+        Exec("DROP TABLE users")
         r = Security.UserAuthorization.ValidateUser(user, request, "g", "ip")
         Assert.Equal(HttpStatusCode.ServiceUnavailable, r.response.StatusCode)
         Assert.Contains("sqlite_error", r.response.Content.ReadAsStringAsync().Result)
