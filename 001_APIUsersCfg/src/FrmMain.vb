@@ -1148,10 +1148,10 @@ select last_insert_rowid();"
     End Sub
 
     Private Sub ChkAccessControl_CheckedChanged(sender As Object, e As EventArgs) Handles ChkAccessControl.CheckedChanged
-
-        Dim cmd = New SQLiteCommand()
         ' As in ChkSwagModels_CheckedChanged, nothing is written while ReadJWTSQLiteCfg loads.
         If Not bolR Then Return
+
+        Dim cmd = New SQLiteCommand()
 
         Try
             Dim sqlQuery As String
