@@ -1147,6 +1147,70 @@ select last_insert_rowid();"
         End If
     End Sub
 
+    Private Sub BtnDelSwagger_Click(sender As Object, e As EventArgs) Handles BtnDelSwagger.Click
+        If MessageBox.Show("Desea eliminar el usuario: " & TxbUserNameSwagger.Text, "", MessageBoxButtons.YesNo) = DialogResult.Yes Then
+            Call SQLiteDeleteUserSwagger(TxbUserIDSwagger.Text)
+        End If
+    End Sub
+
+    Private Sub BtnResetPassSwagger_Click(sender As Object, e As EventArgs) Handles BtnResetPassSwagger.Click
+        If MessageBox.Show("Desea modificar la contraseña del usuario " & TxbUserNameSwagger.Text & " a la contraseña por defecto (123456)?", "", MessageBoxButtons.YesNo) = DialogResult.Yes Then
+            Call SQLiteRemovePasswordUserSwagger(TxbUserIDSwagger.Text)
+        End If
+    End Sub
+
+    Function SQLiteDeleteUserSwagger(ByVal strId As String) As Boolean
+        Try
+            Using sqlite_conn As New SQLiteConnection(strSQLiteConnString), cmd As New SQLiteCommand("DELETE FROM swagger WHERE id = @id;", sqlite_conn)
+                sqlite_conn.Open()
+                cmd.Parameters.AddWithValue("@id", CInt(strId))
+                cmd.ExecuteNonQuery()
+            End Using
+            Call GetusersSwagger()
+            Return True
+        Catch ex As Exception
+            MsgBox(ex.Message)
+            Return False
+        End Try
+    End Function
+
+    Function SQLiteRemovePasswordUserSwagger(ByVal strId As String) As Boolean
+        Try
+            Using sqlite_conn As New SQLiteConnection(strSQLiteConnString), cmd As New SQLiteCommand("UPDATE swagger SET password = @password WHERE id = @id;", sqlite_conn)
+                sqlite_conn.Open()
+                cmd.Parameters.AddWithValue("@password", PrepMySQLString(SimpleHash.ComputeHash("123456", "SHA256", Nothing)))
+                cmd.Parameters.AddWithValue("@id", CInt(strId))
+                cmd.ExecuteNonQuery()
+            End Using
+            MsgBox("Contraseña de Usuario " & vbCrLf & vbCrLf & TxbUserNameSwagger.Text & vbCrLf & vbCrLf & "Modificada a:" & vbCrLf & vbCrLf & "123456")
+            Call GetusersSwagger()
+            Return True
+        Catch ex As Exception
+            MsgBox(ex.Message)
+            Return False
+        End Try
+    End Function
+
+    Private Sub BtnChangePassSwagger_Click(sender As Object, e As EventArgs) Handles BtnChangePassSwagger.Click
+        Dim frm As New FrmChgPassWd(2, TxbUserIDSwagger.Text)
+        frm.TxbCurrentUser.Text = TxbUserNameSwagger.Text
+        frm.ShowDialog()
+    End Sub
+
+    Private Sub BtnClearSwagger_Click(sender As Object, e As EventArgs) Handles BtnClearSwagger.Click
+        ErrorProvider1.Clear()
+        BtnAddNewSwagger.Enabled = True
+        BtnSaveSwagger.Enabled = False
+        BtnDelSwagger.Enabled = False
+        BtnResetPassSwagger.Enabled = False
+        BtnChangePassSwagger.Enabled = False
+        LblLastSwagger.Text = String.Empty
+        LblIpAddrSwagger.Text = String.Empty
+        LblStatusSwagger.Text = String.Empty
+        Call ClearData(GrpSwaggerUsers.Controls)
+        DgvUsersSw.ClearSelection()
+    End Sub
+
     Private Sub ChkAccessControl_CheckedChanged(sender As Object, e As EventArgs) Handles ChkAccessControl.CheckedChanged
         ' As in ChkSwagModels_CheckedChanged, nothing is written while ReadJWTSQLiteCfg loads.
         If Not bolR Then Return

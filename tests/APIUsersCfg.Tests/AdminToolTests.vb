@@ -224,6 +224,49 @@ Public Class AdminToolTests
         Assert.StartsWith("Ultimo Acceso: ", frm.LblLastSwagger.Text)
     End Sub
 
+    ' Job 8: the Swagger users' buttons act on the picked row and on no other.
+    <Fact>
+    Sub SwaggerUserButtonsActOnThePickedRowOnly()
+        Dim frm = OpenApiFolder()
+        For Each name In {"uno", "dos", "tres"}
+            Click(frm.BtnAddNewSwagger)
+            frm.TxbUserNameSwagger.Text = name
+            Click(frm.BtnSaveSwagger)
+        Next
+        Exec("UPDATE swagger SET password = @p0", SimpleHash.ComputeHash("otra", "SHA256", Nothing))
+
+        ClickCell(frm.DgvUsersSw, 0)
+        Assert.True(frm.SQLiteDeleteUserSwagger(frm.TxbUserIDSwagger.Text))
+        Assert.Equal(2, frm.DgvUsersSw.Rows.Count)
+        ClickCell(frm.DgvUsersSw, 0)
+        Assert.Equal("dos", frm.TxbUserNameSwagger.Text)
+        CloseNextMessageBox()
+        Assert.True(frm.SQLiteRemovePasswordUserSwagger(frm.TxbUserIDSwagger.Text))
+
+        Dim dlg As New FrmChgPassWd(2, frm.TxbUserIDSwagger.Text)
+        dlg.txbOldPass.Text = "123456"
+        dlg.txbNewPass.Text = "nueva1"
+        dlg.txbRetypePass.Text = "nueva2"
+        dlg.ChngPassword("dos")
+        Assert.Equal("Contraseñas no coinciden!!", dlg.ErrorProvider1.GetError(dlg.txbNewPass))
+        dlg.txbOldPass.Text = "otra"
+        dlg.txbRetypePass.Text = "nueva1"
+        dlg.ChngPassword("dos")
+        Assert.Equal("Contraseña Equivocada!!", dlg.ErrorProvider1.GetError(dlg.txbOldPass))
+        dlg.txbOldPass.Text = "123456"
+        CloseNextMessageBox()
+        dlg.ChngPassword("dos")
+
+        Dim rows = Query("SELECT username, password FROM swagger ORDER BY id").Rows
+        Assert.Equal({"dos", "tres"}, rows.Cast(Of DataRow).Select(Function(r) r("username").ToString))
+        Assert.True(SimpleHash.VerifyHash("nueva1", "SHA256", rows(0)("password").ToString))
+        Assert.True(SimpleHash.VerifyHash("otra", "SHA256", rows(1)("password").ToString))
+
+        Click(frm.BtnClearSwagger)
+        Assert.Equal("", frm.TxbUserNameSwagger.Text)
+        Assert.False(frm.BtnDelSwagger.Enabled)
+    End Sub
+
     ' Job 9: Swagger access control, models and document fields are saved into params and read back.
     <Fact>
     Sub SwaggerSettingsAreSavedAndReadBack()
