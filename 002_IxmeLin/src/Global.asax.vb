@@ -2,6 +2,9 @@ Public Class WebApiApplication
     Inherits System.Web.HttpApplication
 
     Protected Sub Application_Start()
-        GlobalConfiguration.Configure(AddressOf WebApiConfig.Register)
+        GlobalConfiguration.Configure(Sub(config)
+                                          WebApiConfig.Register(config)
+                                          SwaggerConfig.Register(config)
+                                      End Sub)
     End Sub
 End Class

@@ -8,7 +8,7 @@ Imports Owin
 
 ''' <summary>
 ''' An API folder (Cfg/JWT_Parameters.json and the database) and the Web API's own pipeline,
-''' WebApiConfig.Register then Startup as the host runs them, called in memory.
+''' WebApiConfig.Register, SwaggerConfig.Register then Startup as the host runs them, called in memory.
 ''' </summary>
 Friend Class ApiHost
     Public Shared ReadOnly Jwt As New JWT_Data With {
@@ -34,6 +34,7 @@ Friend Class ApiHost
     Public Sub Start()
         Dim config As New HttpConfiguration()
         WebApiConfig.Register(config)
+        SwaggerConfig.Register(config)
         Dim builder As New Microsoft.Owin.Builder.AppBuilder()
         Call New Startup().Configuration(builder)
         log4net.Config.XmlConfigurator.Configure(New FileInfo(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Web.config")))

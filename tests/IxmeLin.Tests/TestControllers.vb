@@ -38,6 +38,7 @@ Namespace Controllers
         End Function
 
         <ShowInSwagger>
+        <Swagger.Net.Annotations.SwaggerResponse(HttpStatusCode.NotFound, "No existe.")>
         <Route("myapi/shown")>
         <HttpGet>
         Public Function GetShown(Optional q As String = Nothing) As String

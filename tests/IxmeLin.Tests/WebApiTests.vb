@@ -1,7 +1,6 @@
 Imports System.Security.Claims
 Imports System.Web
 Imports System.Web.Hosting
-Imports System.Web.Http.Description
 Imports Swagger.Net
 
 Public Class WebApiTests
@@ -142,25 +141,31 @@ Public Class WebApiTests
         Assert.Contains("HTTPS Required for this call.", r.Body)
     End Sub
 
-    ' Job 6: the Swagger filters on the ApiExplorer of the real configuration.
+    ' Job 6: the Swagger document and page take the params' settings, the root URL and the filters.
     <Fact>
-    Sub SwaggerFiltersKeepMarkedPathsAndMoveTheBasePath()
+    Sub SwaggerDocumentAndPageTakeTheParamsAndTheFilters()
         Dim host As New ApiHost()
-        Dim config As New HttpConfiguration()
-        WebApiConfig.Register(config)
-        config.EnsureInitialized()
-        Dim explorer = config.Services.GetApiExplorer()
-        Dim doc As New SwaggerDocument
-        For Each api In explorer.ApiDescriptions
-            doc.paths("/" & api.RelativePathSansQueryString()) = New PathItem
-        Next
-        Assert.Contains("/order", doc.paths.Keys)
-
-        Call New ShowInSwaggerAttributeFilter().Apply(doc, New SchemaRegistry, explorer)
-        Assert.Equal({"/myapi/shown"}, doc.paths.Keys)
-        Call New ChangeBasepathFilter().Apply(doc, New SchemaRegistry, explorer)
+        Exec("UPDATE params SET swagModel = -1, SwaggerApiVersion = @p0, SwaggerTitle = @p1, SwaggerDescription = @p2,
+SwaggerContactEmail = @p3, SwaggerTokenUrl = @p4, SwaggerDocumentTitle = @p5", "v2", "Mi API", "Pedidos", "ana@example.com",
+             "https://api.example.com/token", "Docs de Mi API")
+        host.Start()
+        Dim r = host.Send("GET", "/swagger/docs/v2", headers:=New Dictionary(Of String, String) From {
+                          {"X-Forwarded-Host", "api.example.com"}, {"X-Forwarded-Proto", "https"}})
+        Assert.Equal(200, r.Status)
+        Dim doc = Newtonsoft.Json.JsonConvert.DeserializeObject(Of SwaggerDocument)(r.Body)
+        Assert.Equal("2.0", doc.swagger)
+        Assert.Equal({"v2", "Mi API", "Pedidos", "ana@example.com"}, {doc.info.version, doc.info.title, doc.info.description, doc.info.contact.email})
+        Assert.Equal("https://api.example.com/token", doc.securityDefinitions("oauth2").tokenUrl)
+        Assert.Equal({"api.example.com", "https"}, {doc.host, doc.schemes.Single()})
         Assert.Equal("/myapi", doc.basePath)
         Assert.Equal({"/shown"}, doc.paths.Keys)
+        Assert.Equal("No existe.", doc.paths("/shown")("get").responses("404").description)
+        Assert.Equal(404, host.Send("GET", "/swagger/docs/v1").Status)
+
+        Dim page = host.Send("GET", "/swagger/ui/index").Body
+        Assert.Contains("<title>Docs de Mi API</title>", page)
+        Assert.Contains("""url"":""http://localhost/swagger/docs/v2""", page)
+        Assert.Contains("""defaultModelsExpandDepth"":-1", page)
     End Sub
 
     <Fact>
