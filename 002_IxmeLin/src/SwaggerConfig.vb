@@ -22,5 +22,7 @@ Public Module SwaggerConfig
                 ' Mostrar Modelos: 1 shows the models section, -1 hides it
                 c.DefaultModelsExpandDepth(mIntSwagModel)
             End Sub)
+        ' Habilitar Usuario/Contraseña: the Swagger pages ask for a swagger user
+        If mBolSwagAuth Then config.MessageHandlers.Add(New Security.SwaggerAuthorizationHandler())
     End Sub
 End Module

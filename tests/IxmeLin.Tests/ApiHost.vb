@@ -52,9 +52,9 @@ Friend Class ApiHost
         Return New JwtSecurityTokenHandler().WriteToken(jwtToken)
     End Function
 
-    ''' <summary>Sends one request through the pipeline; gives the status code and the body.</summary>
+    ''' <summary>Sends one request through the pipeline; gives the status code, the body and the headers.</summary>
     Public Function Send(method As String, pathAndQuery As String, Optional body As String = Nothing, Optional bearer As String = Nothing,
-                         Optional scheme As String = "http", Optional headers As Dictionary(Of String, String) = Nothing) As (Status As Integer, Body As String)
+                         Optional scheme As String = "http", Optional headers As Dictionary(Of String, String) = Nothing) As (Status As Integer, Body As String, Headers As IDictionary(Of String, String()))
         Dim reqHeaders As New Dictionary(Of String, String())(StringComparer.OrdinalIgnoreCase) From {{"Host", {"localhost"}}}
         If body IsNot Nothing Then reqHeaders("Content-Type") = {"application/json"}
         If bearer IsNot Nothing Then reqHeaders("Authorization") = {"Bearer " & bearer}
@@ -73,6 +73,6 @@ Friend Class ApiHost
             {"server.OnSendingHeaders", New Action(Of Action(Of Object), Object)(Sub(callback, state) Return)}}
         app(env).Wait()
         Dim status = If(env.ContainsKey("owin.ResponseStatusCode"), CInt(env("owin.ResponseStatusCode")), 200)
-        Return (status, Text.Encoding.UTF8.GetString(response.ToArray()))
+        Return (status, Text.Encoding.UTF8.GetString(response.ToArray()), CType(env("owin.ResponseHeaders"), IDictionary(Of String, String())))
     End Function
 End Class

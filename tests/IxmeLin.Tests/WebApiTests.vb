@@ -168,6 +168,40 @@ SwaggerContactEmail = @p3, SwaggerTokenUrl = @p4, SwaggerDocumentTitle = @p5", "
         Assert.Contains("""defaultModelsExpandDepth"":-1", page)
     End Sub
 
+    ' Job 9: with swagAuth on, the Swagger pages ask for an active swagger user and each try is recorded.
+    <Fact>
+    Sub SwaggerAccessControlAsksForAnActiveSwaggerUser()
+        Dim host As New ApiHost()
+        Exec("UPDATE params SET swagAuth = 1, SwaggerApiVersion = @p0", "v1")
+        Exec("INSERT INTO swagger (username, password, status, lastaccess) VALUES (@p0, @p1, '1', @p3), (@p2, @p1, '0', @p3)",
+             "ana", SimpleHash.ComputeHash("clave", "SHA256", Nothing), "luis", "2000-01-01 00:00:00")
+        host.Start()
+        Dim basic = Function(user As String, password As String) New Dictionary(Of String, String) From {
+            {"Authorization", "Basic " & Convert.ToBase64String(Text.Encoding.UTF8.GetBytes(user & ":" & password))}}
+        Dim r = host.Send("GET", "/swagger/docs/v1")
+        Assert.Equal(401, r.Status)
+        Assert.Equal({"Basic"}, r.Headers("WWW-Authenticate"))
+        Assert.Equal("{""Message"":""Authorization has been denied for this request.""}", r.Body)
+        Assert.Equal(401, host.Send("GET", "/swagger/docs/v1", headers:=basic("luis", "clave")).Status)
+        Assert.Equal(401, host.Send("GET", "/swagger/docs/v1", headers:=basic("ana", "otra")).Status)
+        r = host.Send("GET", "/swagger/docs/v1", headers:=basic("Ana", "clave"))
+        Assert.Equal(200, r.Status)
+        Assert.Contains("""swagger"":""2.0""", r.Body)
+        Assert.Equal(200, host.Send("POST", "/order", """tienda 7""").Status)
+
+        Assert.Equal(":401:Unauthorized,luis:401:Unauthorized,ana:401:Unauthorized,ana:200:OK",
+                     Query("SELECT group_concat(username || ':' || status || ':' || statusMsg) FROM (SELECT * FROM cardex_swagger WHERE requestUri = '/swagger/docs/v1' ORDER BY id)").Rows(0)(0))
+        Dim users = Query("SELECT laststatus, lastipaddr, lastaccess > '2000-01-01 00:00:00' FROM swagger ORDER BY id")
+        Assert.Equal({"OK", GetIpAddress().Trim, "1"}, {users.Rows(0)(0), users.Rows(0)(1), users.Rows(0)(2).ToString})
+        Assert.Equal("Unauthorized", users.Rows(1)(0))
+
+        host = New ApiHost()
+        Exec("UPDATE params SET SwaggerApiVersion = @p0", "v1")
+        host.Start()
+        Assert.Equal(200, host.Send("GET", "/swagger/docs/v1").Status)
+        Assert.Equal(0, Query("SELECT * FROM cardex_swagger").Rows.Count)
+    End Sub
+
     <Fact>
     Sub HostAsSeenByOriginalClientFollowsForwardedHeaders()
         Dim request As New HttpRequestMessage(HttpMethod.Get, "http://internal:8080/x")
