@@ -215,18 +215,16 @@ Namespace Swagger.Net
         Public Function EnableSwagger(config As HttpConfiguration, configure As Action(Of SwaggerDocsConfig)) As SwaggerEnabledConfiguration
             Dim docs As New SwaggerDocsConfig
             configure(docs)
-            config.Routes.MapHttpRoute("swagger_docs", "swagger/docs/{apiVersion}", Nothing, Nothing, New SwaggerDocsHandler(config, docs))
+            config.Routes.MapHttpRoute("swagger_docs", "swagger/docs/{apiVersion}", Nothing, Nothing, New SwaggerDocsHandler(docs))
             Return New SwaggerEnabledConfiguration(config, docs)
         End Function
     End Module
 
     Friend Class SwaggerDocsHandler
         Inherits HttpMessageHandler
-        Private ReadOnly config As HttpConfiguration
         Private ReadOnly docs As SwaggerDocsConfig
 
-        Public Sub New(config As HttpConfiguration, docs As SwaggerDocsConfig)
-            Me.config = config
+        Public Sub New(docs As SwaggerDocsConfig)
             Me.docs = docs
         End Sub
 
@@ -234,7 +232,7 @@ Namespace Swagger.Net
             If CStr(request.GetRouteData().Values("apiVersion")) <> docs.version Then
                 Return Task.FromResult(New HttpResponseMessage(HttpStatusCode.NotFound))
             End If
-            Dim json = JsonConvert.SerializeObject(docs.GetSwagger(request, config.Services.GetApiExplorer()),
+            Dim json = JsonConvert.SerializeObject(docs.GetSwagger(request, request.GetConfiguration().Services.GetApiExplorer()),
                                                    New JsonSerializerSettings With {.NullValueHandling = NullValueHandling.Ignore})
             Return Task.FromResult(New HttpResponseMessage With {.Content = New StringContent(json, Text.Encoding.UTF8, "application/json")})
         End Function
