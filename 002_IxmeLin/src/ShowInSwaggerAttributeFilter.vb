@@ -24,7 +24,8 @@ Public Class ShowInSwaggerAttributeFilter
 
             If originalPaths.Any(Function(p) p.Key = key) Then
                 Dim kvp = originalPaths.FirstOrDefault(Function(p) p.Key = key)
-                swaggerDoc.paths.Add(kvp)
+                ' Actions that share a route share its path item, which is kept once.
+                swaggerDoc.paths(kvp.Key) = kvp.Value
             End If
 
         Next api

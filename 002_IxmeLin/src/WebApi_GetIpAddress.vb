@@ -14,18 +14,20 @@ Module WebApi_GetIpAddress
             If strXF Is Nothing Then strXF = ""
             If mBolDebugLog = True Then WriteActivityLog("IP ADDR: " & strIpUserAddr.ToString.PadLeft(15) & " -- REMOTE_ADDR: " & strIpAddr.ToString.PadLeft(15) & " -- HTTP_X_FORWARDED_FOR: " & strXF.ToString.PadLeft(15) & ".", 3)
             Dim address As String = ""
-            If IsNothing(xff) Then
+            ' X-Forwarded-For is taken only from a proxy on this machine, and then its last entry, the
+            ' address that proxy saw; any other caller could write the header itself.
+            If IsNothing(xff) OrElse Not IPAddress.IsLoopback(IPAddress.Parse(strIpAddr)) Then
                 address = HttpContext.Current.Request.UserHostAddress
             Else
-                address = HttpContext.Current.Request.Headers("X-Forwarded-For").Split(New Char() {","c}).FirstOrDefault()
+                address = HttpContext.Current.Request.Headers("X-Forwarded-For").Split(New Char() {","c}).LastOrDefault()
             End If
             If address Is Nothing Then
                 Return Nothing
             End If
             Dim addrInfo As System.Net.IPAddress = Nothing
-            IPAddress.TryParse(address, addrInfo)
+            If Not IPAddress.TryParse(address.Trim, addrInfo) Then addrInfo = IPAddress.Parse(strIpAddr)
             If addrInfo.AddressFamily = AddressFamily.InterNetworkV6 Then
-                Dim t = Dns.GetHostEntry(addrInfo).AddressList.First(Function(x) x.AddressFamily = AddressFamily.InterNetwork)
+                Dim t = If(addrInfo.IsIPv4MappedToIPv6, addrInfo.MapToIPv4(), addrInfo)
                 addrInfo = t
             End If
             mIpaddr = addrInfo.ToString.PadLeft(15)

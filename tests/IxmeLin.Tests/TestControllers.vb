@@ -44,6 +44,13 @@ Namespace Controllers
         Public Function GetShown(Optional q As String = Nothing) As String
             Return "ok"
         End Function
+
+        <ShowInSwagger>
+        <Route("myapi/shown")>
+        <HttpPost>
+        Public Function PostShown() As String
+            Return "ok"
+        End Function
     End Class
 
 End Namespace

@@ -160,6 +160,7 @@ SwaggerContactEmail = @p3, SwaggerTokenUrl = @p4, SwaggerDocumentTitle = @p5", "
         Assert.Equal("/myapi", doc.basePath)
         Assert.Equal({"/shown"}, doc.paths.Keys)
         Assert.Equal("No existe.", doc.paths("/shown")("get").responses("404").description)
+        Assert.Equal({"get", "post"}, doc.paths("/shown").Keys.OrderBy(Function(k) k))
         Assert.Equal(404, host.Send("GET", "/swagger/docs/v1").Status)
 
         Dim page = host.Send("GET", "/swagger/ui/index").Body
@@ -212,12 +213,14 @@ SwaggerContactEmail = @p3, SwaggerTokenUrl = @p4, SwaggerDocumentTitle = @p5", "
         Assert.Equal("https://api.example.com", ComputeHostAsSeenByOriginalClient(request))
     End Sub
 
-    ' Job 7: the caller's address from X-Forwarded-For or the connection.
+    ' Job 7: the caller's address from the connection, or from the X-Forwarded-For of a proxy on this machine.
     <Fact>
     Sub IpAddressComesFromForwardedForOrTheConnection()
         HttpContext.Current = New HttpContext(New Caller("10.1.2.3", Nothing))
         Assert.Equal("10.1.2.3", GetIpAddress().Trim)
-        HttpContext.Current = New HttpContext(New Caller("10.1.2.3", "203.0.113.9, 10.0.0.1"))
+        HttpContext.Current = New HttpContext(New Caller("10.1.2.3", "203.0.113.9"))
+        Assert.Equal("10.1.2.3", GetIpAddress().Trim)
+        HttpContext.Current = New HttpContext(New Caller("127.0.0.1", "198.51.100.7, 203.0.113.9"))
         Assert.Equal("203.0.113.9", GetIpAddress().Trim)
         Assert.Equal("    203.0.113.9", mIpaddr)
         HttpContext.Current = Nothing
