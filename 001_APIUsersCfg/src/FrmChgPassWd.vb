@@ -56,7 +56,7 @@ Public Class FrmChgPassWd
             Else
                 ' Cambio normal de contraseña
                 If If(intType = 2, CheckSwaggerPass(txbOldPass.Text), Vars.CheckUserPass(strUser, txbOldPass.Text)) Then
-                    SavePassword(strUser, txbNewPass.Text)
+                    If Not SavePassword(strUser, txbNewPass.Text) Then Exit Sub
                     txbRetypePass.Clear()
                     txbNewPass.Clear()
                     txbOldPass.Clear()
@@ -87,7 +87,7 @@ Public Class FrmChgPassWd
         End If
     End Sub
 
-    Public Sub SavePassword(strUser As String, strPass As String)
+    Public Function SavePassword(strUser As String, strPass As String) As Boolean
         Dim SQLcommand As New SQLiteCommand
         Try
             Dim SQLconnect As New SQLiteConnection() With {
@@ -98,7 +98,7 @@ Public Class FrmChgPassWd
             Dim strNewPasswd As String
 
             ' Pasword nuevo
-            strNewPasswd = "UPDATE users SET password = @password WHERE lower(username) like @username;"
+            strNewPasswd = "UPDATE users SET password = @password WHERE lower(username) = @username;"
             If intType = 2 Then strNewPasswd = "UPDATE swagger SET password = @password WHERE id = @id;"
             ' Both sides are lowercased, so the user name match ignores case.
             SQLcommand.CommandText = strNewPasswd
@@ -114,13 +114,17 @@ Public Class FrmChgPassWd
             SQLconnect.Close()
 
             MsgBox("Contraseña modificada con exito.")
+            Return True
 
         Catch ex As Exception
-            ' Errors are shown here and not rethrown, so ChngPassword still clears the fields and
-            ' closes the form afterwards.
+            ' Errors are shown here and give False, so ChngPassword keeps the form open.
             MsgBox(ex.Message)
+            Return False
+        Finally
+            SQLcommand.Connection?.Close()
+            SQLcommand.Dispose()
         End Try
-    End Sub
+    End Function
 
     Private Sub BtnChgPass_Click(sender As Object, e As EventArgs) Handles BtnChgPass.Click
 

@@ -10,8 +10,6 @@ Public Class FrmIIS
     Private m_OutputThread As Thread
     Private m_ErrorThread As Thread
 
-    Private m_TextToAdd As String
-
     Private Sub FrmIIS_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         CheckForIllegalCrossThreadCalls = False
 
@@ -72,19 +70,23 @@ Public Class FrmIIS
         End Try
         ' Runs only after standard output has closed. Five one-second sleeps then close the form,
         ' about 5 seconds in total.
-        AddText(ConvertFromOem("Waiting 5 secs"))
-        AddTextNoEnter(ConvertFromOem(".....5"))
-        Thread.Sleep(1000)
-        AddTextNoEnter(ConvertFromOem("....4"))
-        Thread.Sleep(1000)
-        AddTextNoEnter(ConvertFromOem("...3"))
-        Thread.Sleep(1000)
-        AddTextNoEnter(ConvertFromOem("..2"))
-        Thread.Sleep(1000)
-        AddTextNoEnter(ConvertFromOem(".1"))
-        Thread.Sleep(1000)
-        AddTextNoEnter(ConvertFromOem("0"))
-        Me.Close()
+        Try
+            AddText(ConvertFromOem("Waiting 5 secs"))
+            AddTextNoEnter(ConvertFromOem(".....5"))
+            Thread.Sleep(1000)
+            AddTextNoEnter(ConvertFromOem("....4"))
+            Thread.Sleep(1000)
+            AddTextNoEnter(ConvertFromOem("...3"))
+            Thread.Sleep(1000)
+            AddTextNoEnter(ConvertFromOem("..2"))
+            Thread.Sleep(1000)
+            AddTextNoEnter(ConvertFromOem(".1"))
+            Thread.Sleep(1000)
+            AddTextNoEnter(ConvertFromOem("0"))
+            Me.Close()
+        Catch ex As Exception
+            ' If the user closed the form meanwhile then take no action (let the thread exit)
+        End Try
     End Sub
 
     Private Sub StreamError()
@@ -95,12 +97,12 @@ Public Class FrmIIS
         Try
             ' Like the output loop, this exits only through the exception raised at end of stream.
             Do While ReadChunk.Length >= 0
-                'Reads the error output
-                ReadChunk = m_Process.StandardError.ReadLine()
                 If ReadChunk.Length > 0 Then
                     'Adds the text to the textbox
                     AddText("Error: " & ReadChunk)
                 End If
+                'Reads the error output
+                ReadChunk = m_Process.StandardError.ReadLine()
             Loop
         Catch ex As Exception
             ' If the process exits prematurly then take no action (let the thread exit)
@@ -119,25 +121,23 @@ Public Class FrmIIS
 #Region "MULTI-THREAD TO THE TEXTBOX"
 
     Private Sub AddText(Text As String)
-        ' A single shared field. Invoke blocks until the UI thread has appended it, so each value
-        ' is used before the next call overwrites it.
-        m_TextToAdd = Text
-        Invoke(New MethodInvoker(AddressOf AddTextToTextBox))
+        ' The text goes with the call, so the output and error threads never overwrite each
+        ' other's line.
+        Invoke(New Action(Of String)(AddressOf AddTextToTextBox), Text)
     End Sub
 
-    Private Sub AddTextToTextBox()
-        txtConsole.AppendText(m_TextToAdd & vbCrLf)
+    Private Sub AddTextToTextBox(Text As String)
+        txtConsole.AppendText(Text & vbCrLf)
         ' Moving the caret to the end keeps the newest line in view.
         txtConsole.SelectionStart = txtConsole.Text.Length
     End Sub
 
     Private Sub AddTextNoEnter(Text As String)
-        m_TextToAdd = Text
-        Invoke(New MethodInvoker(AddressOf AddTextToTextBoxNoEnter))
+        Invoke(New Action(Of String)(AddressOf AddTextToTextBoxNoEnter), Text)
     End Sub
 
-    Private Sub AddTextToTextBoxNoEnter()
-        txtConsole.AppendText(m_TextToAdd)
+    Private Sub AddTextToTextBoxNoEnter(Text As String)
+        txtConsole.AppendText(Text)
         txtConsole.SelectionStart = txtConsole.Text.Length
     End Sub
 #End Region

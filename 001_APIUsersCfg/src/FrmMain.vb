@@ -153,12 +153,12 @@ Public Class FrmMain
         xmlDoc.Load(strPath & "\Web.config")
         If xmlDoc Is Nothing Then Exit Sub
         Try
-            xmlDoc.GetElementsByTagName("appSettings")(0).Attributes(KeyToSet).Value = Value
+            ' Each setting is an <add key="..." value="..."/> element of appSettings.
             Dim NewNode As XmlNode = xmlDoc.SelectSingleNode("//appSettings")
             If NewNode IsNot Nothing Then
                 For Each xn As XmlNode In NewNode
-                    If xn.InnerText(0).ToString = KeyToSet Then
-                        xn.Attributes(KeyToSet).Value = Value
+                    If xn.Attributes?("key")?.Value = KeyToSet Then
+                        xn.Attributes("value").Value = Value
                     End If
                 Next
                 xmlDoc.Save(strPath & "\Web.config")
@@ -419,11 +419,10 @@ Public Class FrmMain
 
             '' debug
 
+            Dim cmd = New SQLiteCommand()
             Try
                 Dim sqlQuery As String
 
-
-                Dim cmd = New SQLiteCommand()
 
                 Dim sqlite_conn As SQLiteConnection
 
@@ -449,6 +448,8 @@ Public Class FrmMain
 
             Catch ex As Exception
                 MsgBox(ex.Message)
+            Finally
+                cmd.Connection?.Close()
             End Try
 
 
@@ -609,7 +610,8 @@ Public Class FrmMain
                 text.Write(jsonCfgString)
             End Using
 
-            Call ReadCFGData()
+            ' Shows the new values and disables this button, as opening the folder does.
+            Call ReadJWTSQLiteCfg()
 
             Call Getusers()
 
@@ -791,9 +793,9 @@ Public Class FrmMain
     End Sub
 
     Function SQLiteSaveUser() As Boolean
+        Dim cmd = New SQLiteCommand()
         Try
             Dim sqlQuery As String
-            Dim cmd = New SQLiteCommand()
 
             Dim sqlite_conn As SQLiteConnection
 
@@ -841,12 +843,14 @@ select last_insert_rowid();"
         Catch ex As Exception
             MsgBox(ex.Message)
             Return False
+        Finally
+            cmd.Connection?.Close()
         End Try
     End Function
     Function SQLiteSaveUserSwagger() As Boolean
+        Dim cmd = New SQLiteCommand()
         Try
             Dim sqlQuery As String
-            Dim cmd = New SQLiteCommand()
 
             Dim sqlite_conn As SQLiteConnection
 
@@ -881,6 +885,8 @@ select last_insert_rowid();"
         Catch ex As Exception
             MsgBox(ex.Message)
             Return False
+        Finally
+            cmd.Connection?.Close()
         End Try
     End Function
 
@@ -905,7 +911,7 @@ select last_insert_rowid();"
             sqlite_conn.Open()
             cmd.Connection = sqlite_conn
             ' Both sides are compared in lowercase, so stored names with any case are matched.
-            sqlQuery = "UPDATE users Set name = @nombre,  email = @correo, role = @role, status = @status, roleid = @roleid WHERE lower(username) Like @username;"
+            sqlQuery = "UPDATE users Set name = @nombre,  email = @correo, role = @role, status = @status, roleid = @roleid WHERE lower(username) = @username;"
 
 
             cmd.CommandText = sqlQuery
@@ -930,6 +936,8 @@ select last_insert_rowid();"
         Catch ex As Exception
             MsgBox(ex.Message)
             Return False
+        Finally
+            cmd.Connection?.Close()
         End Try
     End Function
 
@@ -965,7 +973,7 @@ select last_insert_rowid();"
             sqlite_conn.ConnectionString = strSQLiteConnString
             sqlite_conn.Open()
             cmd.Connection = sqlite_conn
-            sqlQuery = "UPDATE users Set password = @password WHERE lower(username) Like @username;"
+            sqlQuery = "UPDATE users Set password = @password WHERE lower(username) = @username;"
 
 
             cmd.CommandText = sqlQuery
@@ -985,6 +993,8 @@ select last_insert_rowid();"
         Catch ex As Exception
             MsgBox(ex.Message)
             Return False
+        Finally
+            cmd.Connection?.Close()
         End Try
     End Function
 
@@ -1000,7 +1010,7 @@ select last_insert_rowid();"
             sqlite_conn.ConnectionString = strSQLiteConnString
             sqlite_conn.Open()
             cmd.Connection = sqlite_conn
-            sqlQuery = "DELETE FROM users WHERE lower(username) Like @username;"
+            sqlQuery = "DELETE FROM users WHERE lower(username) = @username;"
 
 
             cmd.CommandText = sqlQuery
@@ -1016,6 +1026,8 @@ select last_insert_rowid();"
         Catch ex As Exception
             MsgBox(ex.Message)
             Return False
+        Finally
+            cmd.Connection?.Close()
         End Try
     End Function
 
@@ -1240,7 +1252,8 @@ select last_insert_rowid();"
 
         Catch ex As Exception
             MsgBox(ex.Message)
-
+        Finally
+            cmd.Connection?.Close()
         End Try
 
     End Sub
@@ -1462,7 +1475,8 @@ select last_insert_rowid();"
 
             Catch ex As Exception
                 MsgBox(ex.Message)
-
+            Finally
+                cmd.Connection?.Close()
             End Try
 
 
@@ -1534,8 +1548,7 @@ select last_insert_rowid();"
                                 SwaggerTokenUrl = @SwaggerTokenUrl;"
         Try
             ' If the database file is missing, nothing is written and no message is shown. Errors
-            ' are swallowed as well, so the timed confirmation message is the only sign of
-            ' success.
+            ' are shown in their own message.
             If File.Exists(mStrSQLiteDBFile) Then
 
                 Using lite As New SQLiteConnection(mStrSQLiteConnString)
@@ -1574,6 +1587,7 @@ select last_insert_rowid();"
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 

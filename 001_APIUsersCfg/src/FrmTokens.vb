@@ -23,7 +23,7 @@ Public Class FrmTokens
     Public Sub GetTokens()
         Dim dtTokens As New DataTable
         Try
-            ' Returns silently when there is no database file. Errors below are swallowed and may
+            ' Returns silently when there is no database file. Errors below are shown, and may
             ' leave the grid partly reloaded.
             If Not IO.File.Exists(WebApi_VarsSubsFunc.mStrSQLiteDBFile) Then Exit Sub
             Dim strSQL As String = "SELECT * from tokens ORDER By id ASC;"
@@ -78,12 +78,13 @@ Public Class FrmTokens
                         ChkAll.Checked = False
                         bsData.Filter = Nothing
                     Else
-                        ' CheckState converts to 1 when checked and 0 when unchecked, so user 3
-                        ' gives "status = 1 AND userid = 3" or "status = 0 AND userid = 3".
-                        bsData.Filter = "status = " & ChkAll.CheckState & " AND userid = " & x
+                        ' As in the check box handlers, user 3 gives "status = 1 AND userid = 3"
+                        ' when ChkAll is checked and "userid = 3" when it is not.
+                        bsData.Filter = If(ChkAll.Checked, "status = 1 AND ", "") & "userid = " & x
                     End If
                 End Using
             Catch ex As Exception
+                MsgBox(ex.Message)
             End Try
         Catch ex As Exception
         End Try

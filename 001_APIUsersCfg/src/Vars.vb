@@ -68,10 +68,14 @@ Module Vars
 					mFlgUser = 2
 					rslt = False
 				End If
+				reader.Close()
+				command.Dispose()
 
 			Catch ex As Exception
 				rslt = False
 				mFlgUser = 3
+			Finally
+				conn.Dispose()
 			End Try
 		Else
 			mFlgUser = 2
@@ -98,8 +102,9 @@ Module Vars
 			Using writer As New System.IO.StreamWriter(strCfgFile, False)
 				writer.WriteLine(strData)
 			End Using
+			rslt = True
 		Catch ex As Exception
-
+			MsgBox(ex.Message)
 		End Try
 
 		Return rslt

@@ -46,7 +46,8 @@ Public Class AdminToolTests
     ' Job 3: "Nuevo..." writes the default JWT parameters.
     <Fact>
     Sub DefaultJwtParametersAreWritten()
-        Dim frm = OpenApiFolder(withJwt:=True)
+        Dim frm = OpenApiFolder()
+        Click(frm.BtnDefaultJWT)
         Dim jwt = JsonConvert.DeserializeObject(Of JWT_Data)(File.ReadAllText(mStrJWTParametersFile))
         Assert.Equal("https://localhost", jwt.JWT_ISSUER_TOKEN)
         Assert.Equal("https://localhost", jwt.JWT_AUDIENCE_TOKEN)
@@ -91,17 +92,19 @@ Public Class AdminToolTests
     <Fact>
     Sub ApiUsersAreSavedPickedUpdatedResetAndDeleted()
         Dim frm = OpenApiFolder()
-        AddUser(frm, "Juan", 3)
+        AddUser(frm, "Ju_n", 3)
+        ' "juan" fits "ju_n" read as a LIKE pattern: update, reset and delete leave it alone.
+        AddUser(frm, "juan", 0)
         Dim users = Query("SELECT * FROM users")
-        Assert.Equal("juan", users.Rows(0)("username"))
+        Assert.Equal("ju_n", users.Rows(0)("username"))
         Assert.Equal("mods", users.Rows(0)("role"))
         Assert.Equal(4L, users.Rows(0)("roleid"))
         Assert.True(SimpleHash.VerifyHash("123456", "SHA256", users.Rows(0)("password").ToString))
 
         ClickCell(frm.DgvUsers, 0)
         Assert.Equal("00001", frm.TxbUserID.Text)
-        Assert.Equal("juan", frm.TxbUserName.Text)
-        Assert.Equal("juan@example.com", frm.TxbEmail.Text)
+        Assert.Equal("ju_n", frm.TxbUserName.Text)
+        Assert.Equal("ju_n@example.com", frm.TxbEmail.Text)
         Assert.Equal("4", frm.TxbRolId.Text)
         Assert.StartsWith("Ultimo Acceso: ", frm.LblLast.Text)
         Assert.True(frm.BtnUpdate.Enabled)
@@ -112,20 +115,22 @@ Public Class AdminToolTests
         Click(frm.BtnUpdate)
         Dim row = Query("SELECT name, role, roleid, status FROM users").Rows(0)
         Assert.Equal({"Juan Perez", "admins", 9L, 0L}, row.ItemArray)
+        Assert.Equal("juan Name", Query("SELECT name FROM users WHERE username = 'juan'").Rows(0)(0))
 
         Exec("UPDATE users SET password = @p0", SimpleHash.ComputeHash("otra", "SHA256", Nothing))
         CloseNextMessageBox()
-        Assert.True(frm.SQLiteRemovePasswordUser("Juan"))
-        Assert.True(Vars.CheckUserPass("juan", "123456"))
+        Assert.True(frm.SQLiteRemovePasswordUser("Ju_n"))
+        Assert.True(Vars.CheckUserPass("ju_n", "123456"))
+        Assert.True(Vars.CheckUserPass("juan", "otra"))
 
         ClickCell(frm.DgvUsers, 0)
         Click(frm.BtnClear)
         Assert.Equal("", frm.TxbUserName.Text)
         Assert.False(frm.BtnDel.Enabled)
 
-        Assert.True(frm.SQLiteDeleteUser("JUAN"))
-        Assert.Equal(0, Query("SELECT * FROM users").Rows.Count)
-        Assert.Equal(0, frm.DgvUsers.Rows.Count)
+        Assert.True(frm.SQLiteDeleteUser("JU_N"))
+        Assert.Equal("juan", Query("SELECT username FROM users").Rows.Cast(Of DataRow).Single()(0))
+        Assert.Equal(1, frm.DgvUsers.Rows.Count)
     End Sub
 
     <Fact>
@@ -143,25 +148,27 @@ Public Class AdminToolTests
     <Fact>
     Sub ApiUserPasswordChangesOnlyWithMatchingEntries()
         Dim frm = OpenApiFolder()
-        AddUser(frm, "ana", 1)
+        AddUser(frm, "ana_b", 1)
+        AddUser(frm, "anaxb", 1)
         Dim dlg As New FrmChgPassWd(0)
 
         dlg.txbOldPass.Text = "123456"
         dlg.txbNewPass.Text = "nueva1"
         dlg.txbRetypePass.Text = "nueva2"
-        dlg.ChngPassword("ana")
+        dlg.ChngPassword("ana_b")
         Assert.Equal("Contraseñas no coinciden!!", dlg.ErrorProvider1.GetError(dlg.txbNewPass))
 
         dlg.txbOldPass.Text = "mala"
         dlg.txbRetypePass.Text = "nueva1"
-        dlg.ChngPassword("ana")
+        dlg.ChngPassword("ana_b")
         Assert.Equal("Contraseña Equivocada!!", dlg.ErrorProvider1.GetError(dlg.txbOldPass))
-        Assert.True(Vars.CheckUserPass("ana", "123456"))
+        Assert.True(Vars.CheckUserPass("ana_b", "123456"))
 
         dlg.txbOldPass.Text = "123456"
         CloseNextMessageBox()
-        dlg.ChngPassword("ana")
-        Assert.True(Vars.CheckUserPass("ana", "nueva1"))
+        dlg.ChngPassword("ana_b")
+        Assert.True(Vars.CheckUserPass("ana_b", "nueva1"))
+        Assert.True(Vars.CheckUserPass("anaxb", "123456"))
         Assert.Equal("", dlg.txbNewPass.Text)
     End Sub
 
@@ -307,6 +314,8 @@ Public Class AdminToolTests
         Assert.Equal("uno", one.TxbUsername.Text)
         one.ChkAll.Checked = False
         Assert.Equal(2, one.DGVTokens.Rows.Count)
+        one.ChkUtc.Checked = False
+        Assert.Equal(2, one.DGVTokens.Rows.Count)
 
         Dim all As New FrmTokens(0)
         Raise(all, "OnLoad")
@@ -362,6 +371,23 @@ Public Class AdminToolTests
             dir = Path.GetDirectoryName(dir.TrimEnd(Path.DirectorySeparatorChar))
         End While
         Environment.SetEnvironmentVariable("PATH", Path.Combine(dir, "stubs", "iisreset", "bin") & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
+        Dim text = RunIisReset()
+        Assert.Contains("successfully restarted", text)
+        Assert.Contains(".....5....4...3..2.1", text)
+
+        ' Every line of the error stream is shown, the first one too.
+        Dim errors = Path.Combine(Path.GetTempPath(), "iis_" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(errors)
+        File.WriteAllText(Path.Combine(errors, "iisreset.exe"), "#!/bin/sh" & vbLf & "echo uno >&2" & vbLf & "echo dos >&2" & vbLf)
+        Process.Start("chmod", "+x " & Path.Combine(errors, "iisreset.exe")).WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", errors & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
+        text = RunIisReset()
+        Assert.Contains("Error: uno", text)
+        Assert.Contains("Error: dos", text)
+    End Sub
+
+    ''' <summary>Shows FrmIIS until it closes by itself; gives its text.</summary>
+    Private Function RunIisReset() As String
         Dim frm As New FrmIIS
         Dim text As String = ""
         AddHandler frm.FormClosing, Sub() text = frm.txtConsole.Text
@@ -371,8 +397,7 @@ Public Class AdminToolTests
             Application.DoEvents()
             Threading.Thread.Sleep(20)
         End While
-        Assert.Contains("successfully restarted", text)
-        Assert.Contains(".....5....4...3..2.1", text)
-    End Sub
+        Return text
+    End Function
 
 End Class
