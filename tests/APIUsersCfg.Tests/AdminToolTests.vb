@@ -24,7 +24,7 @@ Public Class AdminToolTests
         Assert.True(Vars.mBoolLoginData)
 
         Vars.strLastUser = "otro"
-        Vars.SaveCFGData()
+        Assert.True(Vars.SaveCFGData())
         Assert.Equal("otro", JsonConvert.DeserializeObject(Of CfgData)(File.ReadAllText(Vars.strCfgFile)).LastUser)
     End Sub
 
