@@ -1321,12 +1321,12 @@ select last_insert_rowid();"
         JWT_SECRET_KEY = JwtCfgData.JWT_SECRET_KEY
         JWT_SQL_SERVER = JwtCfgData.JWT_SQL_SERVER
 
-        mStrSQLServer = JWT_Paratemers_Data.JWT_SQL_SERVER
-        mStrDBPassword = JWT_Paratemers_Data.JWT_SQLITE_PASSWORD
-        mStrSecretKey = JWT_Paratemers_Data.JWT_SECRET_KEY
-        mStrIssuerURL = JWT_Paratemers_Data.JWT_ISSUER_TOKEN
-        mStrAudience = JWT_Paratemers_Data.JWT_AUDIENCE_TOKEN
-        mIntMinutes = JWT_Paratemers_Data.JWT_EXPIRE_MINUTES
+        mStrSQLServer = JWT_Parameters_Data.JWT_SQL_SERVER
+        mStrDBPassword = JWT_Parameters_Data.JWT_SQLITE_PASSWORD
+        mStrSecretKey = JWT_Parameters_Data.JWT_SECRET_KEY
+        mStrIssuerURL = JWT_Parameters_Data.JWT_ISSUER_TOKEN
+        mStrAudience = JWT_Parameters_Data.JWT_AUDIENCE_TOKEN
+        mIntMinutes = JWT_Parameters_Data.JWT_EXPIRE_MINUTES
 
         TxbSQLitePassword.Text = JWT_SQLITE_PASSWORD
         TxbAudienceToken.Text = JWT_AUDIENCE_TOKEN

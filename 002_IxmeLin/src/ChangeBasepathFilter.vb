@@ -13,7 +13,7 @@ Public Class ChangeBasepathFilter
 
         For Each path In paths
             swaggerDoc.paths.Remove(path.Key)
-            swaggerDoc.paths.Add(path.Key.Replace(swaggerDoc.basePath, [String].Empty), path.Value)
+            swaggerDoc.paths.Add(path.Key.Replace(swaggerDoc.basePath, String.Empty), path.Value)
         Next
 
     End Sub

@@ -37,7 +37,6 @@ Public Module HttpRequestMessageExtensions
         If ("http".Equals(originalScheme, StringComparison.InvariantCultureIgnoreCase) AndAlso originalPort = 80) OrElse ("https".Equals(originalScheme, StringComparison.InvariantCultureIgnoreCase) AndAlso originalPort = 443) Then
             Return originalScheme + "://" + originalHost + mStrBasePath
         Else
-            Dim hostWithPort As String = originalScheme + "://" + originalHost + ":" + originalPort.ToString()
             Return originalScheme + "://" + originalHost + mStrBasePath
         End If
     End Function

@@ -5,7 +5,7 @@ Public Module WebApiConfig
     Public Sub Register(ByVal config As HttpConfiguration)
         ' Web API configuration and services
         WebApi_VarsSubsFunc.mBolOwinWebApi = False
-        If (Not (ReadJWTParameters() = True)) Then
+        If Not ReadJWTParameters() Then
             Throw New Exception("An exception has occurred. JWT_Parameters.json Error!!")
         End If
         ' Web API routes

@@ -12,7 +12,7 @@ Module WebApi_GetIpAddress
             Dim strIpUserAddr As String = HttpContext.Current.Request.UserHostAddress
             Dim strXF As String = xff
             If strXF Is Nothing Then strXF = ""
-            If mBolDebugLog = True Then WriteActivityLog("IP ADDR: " & strIpUserAddr.ToString.PadLeft(15) & " -- REMOTE_ADDR: " & strIpAddr.ToString.PadLeft(15) & " -- HTTP_X_FORWARDED_FOR: " & strXF.ToString.PadLeft(15) & ".", 3)
+            If mBolDebugLog = True Then WriteActivityLog("IP ADDR: " & strIpUserAddr.PadLeft(15) & " -- REMOTE_ADDR: " & strIpAddr.PadLeft(15) & " -- HTTP_X_FORWARDED_FOR: " & strXF.PadLeft(15) & ".", enumEventLogEntryType.DebugEvent)
             Dim address As String = ""
             ' X-Forwarded-For is taken only from a proxy on this machine, and then its last entry, the
             ' address that proxy saw; any other caller could write the header itself.
@@ -27,13 +27,12 @@ Module WebApi_GetIpAddress
             Dim addrInfo As System.Net.IPAddress = Nothing
             If Not IPAddress.TryParse(address.Trim, addrInfo) Then addrInfo = IPAddress.Parse(strIpAddr)
             If addrInfo.AddressFamily = AddressFamily.InterNetworkV6 Then
-                Dim t = If(addrInfo.IsIPv4MappedToIPv6, addrInfo.MapToIPv4(), addrInfo)
-                addrInfo = t
+                addrInfo = If(addrInfo.IsIPv4MappedToIPv6, addrInfo.MapToIPv4(), addrInfo)
             End If
             mIpaddr = addrInfo.ToString.PadLeft(15)
             Return addrInfo.ToString.PadLeft(15)
         Catch ex As Exception
-            WriteActivityLog("Error on GetIpAddress -- " & ex.Message, 2)
+            WriteActivityLog("Error on GetIpAddress -- " & ex.Message, enumEventLogEntryType.ErrorEventType)
             mIpaddr = "xxx.xxx.xxx.xxx"
             Return "xxx.xxx.xxx.xxx"
         End Try

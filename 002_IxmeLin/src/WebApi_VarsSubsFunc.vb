@@ -17,7 +17,7 @@ Public Module WebApi_VarsSubsFunc
     Public mStrJWTParametersFile As String = mPathWEBAPI & "Cfg\JWT_Parameters.json"
 
     ' JWT parameters
-    Public JWT_Paratemers_Data As New JWT_Data
+    Public JWT_Parameters_Data As New JWT_Data
     Public mStrSQLServer As String
     Public mStrDBPassword As String
     Public mStrSecretKey As String
@@ -45,7 +45,7 @@ Public Module WebApi_VarsSubsFunc
     Public mBolOwinWebApi As Boolean
     Public mStrBasePath As String = String.Empty
     Public mStrTokenUserName As String = String.Empty
-    Public mStrAuthorizationOverride As Boolean
+    Public mBolAuthorizationOverride As Boolean
     Public mIpaddr As String
 
     ' Logs
@@ -136,13 +136,13 @@ INSERT OR IGNORE INTO params (id) VALUES (@id);"
         Try
             Dim data = JsonConvert.DeserializeObject(Of JWT_Data)(File.ReadAllText(mStrJWTParametersFile))
             If data IsNot Nothing Then
-                JWT_Paratemers_Data = data
-                mStrSQLServer = JWT_Paratemers_Data.JWT_SQL_SERVER
-                mStrDBPassword = JWT_Paratemers_Data.JWT_SQLITE_PASSWORD
-                mStrSecretKey = JWT_Paratemers_Data.JWT_SECRET_KEY
-                mStrIssuerURL = JWT_Paratemers_Data.JWT_ISSUER_TOKEN
-                mStrAudience = JWT_Paratemers_Data.JWT_AUDIENCE_TOKEN
-                mIntMinutes = JWT_Paratemers_Data.JWT_EXPIRE_MINUTES
+                JWT_Parameters_Data = data
+                mStrSQLServer = JWT_Parameters_Data.JWT_SQL_SERVER
+                mStrDBPassword = JWT_Parameters_Data.JWT_SQLITE_PASSWORD
+                mStrSecretKey = JWT_Parameters_Data.JWT_SECRET_KEY
+                mStrIssuerURL = JWT_Parameters_Data.JWT_ISSUER_TOKEN
+                mStrAudience = JWT_Parameters_Data.JWT_AUDIENCE_TOKEN
+                mIntMinutes = JWT_Parameters_Data.JWT_EXPIRE_MINUTES
                 bolRead = True
             End If
         Catch ex As Exception

@@ -21,13 +21,13 @@ Namespace Controllers
         End Sub
 
         ' --------------------------------------------------
-        ' POST: api/store
+        ' POST: order
         <Route("order")>
         <ResponseType(GetType(Models.PostResponse))>
         <HttpPost>
-        Public Async Function Post(<FromBody()> ByVal value As [String]) As Task(Of IHttpActionResult)
+        Public Async Function Post(<FromBody()> ByVal value As String) As Task(Of IHttpActionResult)
 
-            Await foo()
+            Await ReadJWTLogFile()
 
             Dim mHeaders As System.Net.Http.Headers.HttpRequestHeaders = Me.Request.Headers
             Dim mStrSignature As String = String.Empty
@@ -35,7 +35,7 @@ Namespace Controllers
 
             Try
                 If mHeaders.Contains("Rappi-Signature") Then
-                    mStrSignature = mHeaders.GetValues("Rappi-Signature").FirstOrDefault().ToString()
+                    mStrSignature = mHeaders.GetValues("Rappi-Signature").FirstOrDefault()
                 End If
             Catch ex As Exception
                 WebApi_VarsSubsFunc.WriteActivityLog("Error sig - " + ex.Message, enumEventLogEntryType.ErrorEventType)
@@ -51,10 +51,10 @@ Namespace Controllers
 
         End Function
 
-        Public Shared Async Function foo() As Task
+        Public Shared Async Function ReadJWTLogFile() As Task
             If File.Exists(WebApi_VarsSubsFunc.mStrJWTLogFile) Then
                 Using reader As StreamReader = New StreamReader(WebApi_VarsSubsFunc.mStrJWTLogFile)
-                    Dim line As String = Await reader.ReadToEndAsync()
+                    Await reader.ReadToEndAsync()
                 End Using
             End If
         End Function

@@ -35,11 +35,11 @@ Namespace Security
 
                 If Not actionContext.Request.RequestUri.Scheme.Equals(Uri.UriSchemeHttps) Then
 
-                    Dim ContoFilters = actionContext.ControllerContext.ControllerDescriptor.GetFilters()
-                    Dim ContaFilters = actionContext.ActionDescriptor.GetFilters()
+                    Dim ControllerFilters = actionContext.ControllerContext.ControllerDescriptor.GetFilters()
+                    Dim ActionFilters = actionContext.ActionDescriptor.GetFilters()
 
-                    If (ContoFilters IsNot Nothing AndAlso ContoFilters.Select(Function(t) t.GetType() = GetType(HttpsValidator)).Count() > 0) OrElse
-                            (ContaFilters IsNot Nothing AndAlso ContaFilters.Select(Function(t) t.GetType() = GetType(HttpsValidator)).Count() > 0) Then
+                    If (ControllerFilters IsNot Nothing AndAlso ControllerFilters.Select(Function(t) t.GetType() = GetType(HttpsValidator)).Count() > 0) OrElse
+                            (ActionFilters IsNot Nothing AndAlso ActionFilters.Select(Function(t) t.GetType() = GetType(HttpsValidator)).Count() > 0) Then
 
                         Dim oItm = New With {.Message = "HTTPS Required for this call."}
 

@@ -74,7 +74,7 @@ UPDATE swagger SET lastaccess = CURRENT_TIMESTAMP, laststatus = @statusMsg, last
                 WriteActivityLog("cardex_swagger -- " & ex.Message, enumEventLogEntryType.ErrorEventType)
             End Try
             'Write Log
-            WriteActivityLog(strIpAddr & " -- " & strUser & " -- " & CInt(response.StatusCode) & " -- " & response.StatusCode.ToString & " -- " & strPath, 9)
+            WriteActivityLog(strIpAddr & " -- " & strUser & " -- " & CInt(response.StatusCode) & " -- " & response.StatusCode.ToString & " -- " & strPath, enumEventLogEntryType.AuthEvent)
             Return response
         End Function
 

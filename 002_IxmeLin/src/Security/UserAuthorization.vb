@@ -16,15 +16,15 @@ Namespace Security
                     Dim hdrs As Headers.HttpRequestHeaders = .Headers
                     Dim mthd As String = .Method.ToString
                     If hdrs.Contains("Authorization") Then
-                        strToken = hdrs.GetValues("Authorization").FirstOrDefault.ToString
+                        strToken = hdrs.GetValues("Authorization").FirstOrDefault
                     End If
                     If strToken.StartsWith("Bearer ") Then strToken = strToken.Replace("Bearer ", "")
-                    AddCardexTokens(actionContext.Request.RequestUri.AbsolutePath, mthd, 401, HttpStatusCode.Unauthorized.ToString, WebApi_GetIpAddress.GetIpAddress.Trim, strToken)
+                    AddCardexTokens(actionContext.Request.RequestUri.AbsolutePath, mthd, HttpStatusCode.Unauthorized, HttpStatusCode.Unauthorized.ToString, WebApi_GetIpAddress.GetIpAddress.Trim, strToken)
                 End With
                 'Write Log
                 Dim strIpAddr As String = GetIpAddress()
-                WriteActivityLog(strIpAddr & " -- " & mStrTokenUserName & " -- " & CType(401, String) & " -- " & HttpStatusCode.Unauthorized.ToString & " -- " & "Authorization has been denied for this request." _
-                , 9)
+                WriteActivityLog(strIpAddr & " -- " & mStrTokenUserName & " -- " & CInt(HttpStatusCode.Unauthorized) & " -- " & HttpStatusCode.Unauthorized.ToString & " -- " & "Authorization has been denied for this request." _
+                , enumEventLogEntryType.AuthEvent)
                 Dim json As String = JsonConvert.SerializeObject(New With {.Message = "Authorization has been denied for this request."})
                 actionContext.Response = New Net.Http.HttpResponseMessage() With {.StatusCode = Net.HttpStatusCode.Unauthorized, .Content = New StringContent(json, System.Text.Encoding.UTF8, "application/json")}
             Else
@@ -33,15 +33,15 @@ Namespace Security
                     Dim hdrs As Headers.HttpRequestHeaders = .Headers
                     Dim mthd As String = .Method.ToString
                     If hdrs.Contains("Authorization") Then
-                        strToken = hdrs.GetValues("Authorization").FirstOrDefault.ToString
+                        strToken = hdrs.GetValues("Authorization").FirstOrDefault
                     End If
                     If strToken.StartsWith("Bearer ") Then strToken = strToken.Replace("Bearer ", "")
-                    AddCardexTokens(actionContext.Request.RequestUri.AbsolutePath, mthd, 403, HttpStatusCode.Forbidden.ToString, WebApi_GetIpAddress.GetIpAddress.Trim, strToken)
+                    AddCardexTokens(actionContext.Request.RequestUri.AbsolutePath, mthd, HttpStatusCode.Forbidden, HttpStatusCode.Forbidden.ToString, WebApi_GetIpAddress.GetIpAddress.Trim, strToken)
                 End With
                 'Write Log
                 Dim strIpAddr As String = GetIpAddress()
-                WriteActivityLog(strIpAddr & " -- " & mStrTokenUserName & " -- " & CType(403, String) & " -- " & HttpStatusCode.Forbidden.ToString & " -- " & "Client authenticated but does not have permission to access the requested resource." _
-                , 9)
+                WriteActivityLog(strIpAddr & " -- " & mStrTokenUserName & " -- " & CInt(HttpStatusCode.Forbidden) & " -- " & HttpStatusCode.Forbidden.ToString & " -- " & "Client authenticated but does not have permission to access the requested resource." _
+                , enumEventLogEntryType.AuthEvent)
                 Dim json As String = JsonConvert.SerializeObject(New With {.Message = "Client authenticated but does not have permission to access the requested resource."})
                 actionContext.Response = New Net.Http.HttpResponseMessage() With {.StatusCode = Net.HttpStatusCode.Forbidden, .Content = New StringContent(json, System.Text.Encoding.UTF8, "application/json")}
             End If
@@ -56,14 +56,14 @@ Namespace Security
                         Dim hdrs As Headers.HttpRequestHeaders = .Headers
                         Dim mthd As String = .Method.ToString
                         If hdrs.Contains("Authorization") Then
-                            strToken = hdrs.GetValues("Authorization").FirstOrDefault.ToString
+                            strToken = hdrs.GetValues("Authorization").FirstOrDefault
                         End If
                         If strToken.StartsWith("Bearer ") Then strToken = strToken.Replace("Bearer ", "")
-                        AddCardexTokens(actionContext.Request.RequestUri.AbsolutePath, mthd, 202, HttpStatusCode.Accepted.ToString, WebApi_GetIpAddress.GetIpAddress.Trim, strToken)
+                        AddCardexTokens(actionContext.Request.RequestUri.AbsolutePath, mthd, HttpStatusCode.Accepted, HttpStatusCode.Accepted.ToString, WebApi_GetIpAddress.GetIpAddress.Trim, strToken)
                     End With
                     'Write Log
                     Dim strIpAddr As String = GetIpAddress()
-                    WriteActivityLog(strIpAddr & " -- " & mStrTokenUserName & " -- " & CType(202, String) & " -- " & HttpStatusCode.Accepted.ToString, 9)
+                    WriteActivityLog(strIpAddr & " -- " & mStrTokenUserName & " -- " & CInt(HttpStatusCode.Accepted) & " -- " & HttpStatusCode.Accepted.ToString, enumEventLogEntryType.AuthEvent)
                 Else
                     'Token might have expired
                     HandleUnauthorizedRequest(actionContext)
@@ -75,15 +75,15 @@ Namespace Security
                     Dim hdrs As Headers.HttpRequestHeaders = .Headers
                     Dim mthd As String = .Method.ToString
                     If hdrs.Contains("Authorization") Then
-                        strToken = hdrs.GetValues("Authorization").FirstOrDefault.ToString
+                        strToken = hdrs.GetValues("Authorization").FirstOrDefault
                     End If
                     If strToken.StartsWith("Bearer ") Then strToken = strToken.Replace("Bearer ", "")
-                    Dim strTokenClean As String = actionContext.Request.RequestUri.AbsolutePath
-                    If mStrAuthorizationOverride = True Then strToken = "DEBUG MODE"
+                    Dim strRequestPath As String = actionContext.Request.RequestUri.AbsolutePath
+                    If mBolAuthorizationOverride = True Then strToken = "DEBUG MODE"
                     Dim strIpAddr As String = WebApi_GetIpAddress.GetIpAddress()
-                    WebApi_VarsSubsFunc.AddCardexTokens(strTokenClean, mthd, 202, HttpStatusCode.Accepted.ToString, strIpAddr.Trim, strToken)
+                    WebApi_VarsSubsFunc.AddCardexTokens(strRequestPath, mthd, HttpStatusCode.Accepted, HttpStatusCode.Accepted.ToString, strIpAddr.Trim, strToken)
                     'Write Log
-                    WriteActivityLog(strIpAddr & " -- " & mStrTokenUserName & " -- " & 202 & " -- " & HttpStatusCode.Accepted.ToString, 9)
+                    WriteActivityLog(strIpAddr & " -- " & mStrTokenUserName & " -- " & CInt(HttpStatusCode.Accepted) & " -- " & HttpStatusCode.Accepted.ToString, enumEventLogEntryType.AuthEvent)
                 End With
             End If
         End Sub
@@ -94,9 +94,9 @@ Namespace Security
         Inherits AuthorizeAttribute
 
         Protected Overrides Function IsAuthorized(ByVal actioncontext As System.Web.Http.Controllers.HttpActionContext) As Boolean
-            mStrAuthorizationOverride = False
+            mBolAuthorizationOverride = False
             If GetDebugVar() = True Then
-                mStrAuthorizationOverride = True
+                mBolAuthorizationOverride = True
                 Return True
             End If
             Return MyBase.IsAuthorized(actioncontext)
@@ -132,7 +132,7 @@ Namespace Security
                         Dim e As New JSON_Token_ResponseError
                         e.error = "sqlite_error"
                         e.msg = result.msg
-                        WriteActivityLog("SessionID: " & strGUID & " -- " & ip & " -- User: " & strUser & " -- " & e.error & " " & e.msg, 1)
+                        WriteActivityLog("SessionID: " & strGUID & " -- " & ip & " -- User: " & strUser & " -- " & e.error & " " & e.msg, enumEventLogEntryType.InformationEvent)
                         Dim j As String = JsonConvert.SerializeObject(e)
                         Dim msg As System.Net.Http.HttpResponseMessage = request.CreateResponse(HttpStatusCode.ServiceUnavailable)
                         msg.Content = New StringContent(j, System.Text.Encoding.UTF8, "application/json")
@@ -147,7 +147,7 @@ Namespace Security
                             e.error = "invalid_grant"
                             e.msg = "Sorry your account is inactive. Please contact your administrator."
                             Dim j As String = JsonConvert.SerializeObject(e)
-                            WriteActivityLog("SessionID: " & strGUID & " -- " & ip & " -- User: " & strUser & " -- " & e.error & " " & e.msg, 1)
+                            WriteActivityLog("SessionID: " & strGUID & " -- " & ip & " -- User: " & strUser & " -- " & e.error & " " & e.msg, enumEventLogEntryType.InformationEvent)
                             Dim msg As System.Net.Http.HttpResponseMessage = request.CreateResponse(HttpStatusCode.Unauthorized)
                             msg.Content = New StringContent(j, System.Text.Encoding.UTF8, "application/json")
                             msg.Headers.Location = New Uri(request.RequestUri.ToString())
@@ -158,13 +158,13 @@ Namespace Security
                 Else  'is anonymous
                     result.status = True
                     result.valid = "1"
-                    result.userid = CInt("999")
+                    result.userid = 999
                     result.user = "Anonymous"
                     r.status = True
                     r.user = result
                 End If
             Catch ex As Exception
-                WriteActivityLog("User Error! - " & ex.Message, 2)
+                WriteActivityLog("User Error! - " & ex.Message, enumEventLogEntryType.ErrorEventType)
             End Try
             Return r
         End Function
