@@ -118,7 +118,7 @@ Partial Class FrmMain
         Me.ChkAccessControl = New System.Windows.Forms.CheckBox()
         Me.Label16 = New System.Windows.Forms.Label()
         Me.Label12 = New System.Windows.Forms.Label()
-        Me.TxbRead = New System.Windows.Forms.Button()
+        Me.BtnRead = New System.Windows.Forms.Button()
         Me.BtnSaveCfg = New System.Windows.Forms.Button()
         Me.TabControl2 = New System.Windows.Forms.TabControl()
         Me.TabPage1 = New System.Windows.Forms.TabPage()
@@ -1070,14 +1070,14 @@ Partial Class FrmMain
         Me.Label12.TabIndex = 44
         Me.Label12.Text = "Ruta"
         '
-        'TxbRead
+        'BtnRead
         '
-        Me.TxbRead.Location = New System.Drawing.Point(412, 11)
-        Me.TxbRead.Name = "TxbRead"
-        Me.TxbRead.Size = New System.Drawing.Size(75, 22)
-        Me.TxbRead.TabIndex = 45
-        Me.TxbRead.Text = "Abrir"
-        Me.TxbRead.UseVisualStyleBackColor = True
+        Me.BtnRead.Location = New System.Drawing.Point(412, 11)
+        Me.BtnRead.Name = "BtnRead"
+        Me.BtnRead.Size = New System.Drawing.Size(75, 22)
+        Me.BtnRead.TabIndex = 45
+        Me.BtnRead.Text = "Abrir"
+        Me.BtnRead.UseVisualStyleBackColor = True
         '
         'BtnSaveCfg
         '
@@ -1139,7 +1139,7 @@ Partial Class FrmMain
         Me.Controls.Add(Me.TabControl2)
         Me.Controls.Add(Me.BtnResetIIS)
         Me.Controls.Add(Me.BtnSaveCfg)
-        Me.Controls.Add(Me.TxbRead)
+        Me.Controls.Add(Me.BtnRead)
         Me.Controls.Add(Me.Label12)
         Me.Controls.Add(Me.BtnValidations)
         Me.Controls.Add(Me.BtnTokensAll)
@@ -1241,7 +1241,7 @@ Partial Class FrmMain
     Friend WithEvents Label19 As Label
     Friend WithEvents ChkAccessControl As CheckBox
     Friend WithEvents Label12 As Label
-    Friend WithEvents TxbRead As Button
+    Friend WithEvents BtnRead As Button
     Friend WithEvents Label13 As Label
     Friend WithEvents TxbRolId As TextBox
     Friend WithEvents ChkSwagModels As CheckBox

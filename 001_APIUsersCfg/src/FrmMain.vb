@@ -129,7 +129,6 @@ Public Class FrmMain
             ' same text.
             xmlDoc.Load(strPath & "\Web.config")
 
-            Dim xmlElem As XmlElement = xmlDoc.DocumentElement
             Dim appsettingsNode As XmlNode = xmlDoc.SelectSingleNode("//appSettings")
 
             Dim el As XmlElement = TryCast(appsettingsNode.SelectSingleNode(String.Format("//add[@key='{0}']", key)), XmlElement)
@@ -137,10 +136,6 @@ Public Class FrmMain
             ReadValue = el.GetAttribute("value")
 
         Catch ex As Exception
-            Dim strE As String
-
-            strE = ex.Message.ToString
-
             ReadValue = "Error reading key: " & key
 
         End Try
@@ -290,7 +285,7 @@ Public Class FrmMain
                 AppCfgData.Roles = lstRoles
                 AppCfgData.LastUser = "admin"
 
-                Dim jsonCfgString As String = JsonConvert.SerializeObject(AppCfgData, Newtonsoft.Json.Formatting.Indented).ToString
+                Dim jsonCfgString As String = JsonConvert.SerializeObject(AppCfgData, Newtonsoft.Json.Formatting.Indented)
 
                 Using text As StreamWriter = New StreamWriter(strCfgFile, False)
                     text.WriteLine(jsonCfgString)
@@ -397,7 +392,7 @@ Public Class FrmMain
             JwtCfgData.JWT_SQLITE_PASSWORD = JWT_SQLITE_PASSWORD
             JwtCfgData.JWT_SQL_SERVER = JWT_SQL_SERVER
 
-            jsonCfgString = JsonConvert.SerializeObject(JwtCfgData, Newtonsoft.Json.Formatting.Indented).ToString
+            jsonCfgString = JsonConvert.SerializeObject(JwtCfgData, Newtonsoft.Json.Formatting.Indented)
 
             Try
                 Directory.CreateDirectory(mPathWEBAPI & "Cfg")
@@ -488,7 +483,7 @@ Public Class FrmMain
         Call GrpWebCfgEnabled(ChkWebCfg.Checked)
     End Sub
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles BtnSaveJwt.Click
+    Private Sub BtnSaveJwt_Click(sender As Object, e As EventArgs) Handles BtnSaveJwt.Click
         Call SaveJWTJsonCFG()
     End Sub
 
@@ -513,14 +508,14 @@ Public Class FrmMain
             dgv.RowHeadersDefaultCellStyle.Font = New Font("Consolas", 8, FontStyle.Regular)
             dgv.RowHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             dgv.RowHeadersVisible = False
-            dgv.RowHeadersWidth = "55"
+            dgv.RowHeadersWidth = 55
             dgv.ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
             dgv.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing
             dgv.ColumnHeadersVisible = True
 
-            Dim dgvCellStyle6 As New DataGridViewCellStyle
-            dgvCellStyle6.BackColor = Color.GreenYellow
-            dgv.AlternatingRowsDefaultCellStyle = dgvCellStyle6
+            Dim dgvCellStyle As New DataGridViewCellStyle
+            dgvCellStyle.BackColor = Color.GreenYellow
+            dgv.AlternatingRowsDefaultCellStyle = dgvCellStyle
 
             For Each col As DataGridViewColumn In dgv.Columns
 
@@ -584,7 +579,7 @@ Public Class FrmMain
         End Try
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles BtnDefaultJWT.Click
+    Private Sub BtnDefaultJWT_Click(sender As Object, e As EventArgs) Handles BtnDefaultJWT.Click
         Call CreateDefaultJWTParameters()
     End Sub
     Sub CreateDefaultJWTParameters()
@@ -601,10 +596,10 @@ Public Class FrmMain
             JwtCfgData.JWT_SQLITE_PASSWORD = "YOUR_SQLITE_PASSWORD"
             ' The default SQL Server target is this machine's host name, the SQLExpress instance,
             ' and port 1433.
-            JwtCfgData.JWT_SQL_SERVER = Dns.GetHostName().ToString & "\SQLExpress,1433"
+            JwtCfgData.JWT_SQL_SERVER = Dns.GetHostName() & "\SQLExpress,1433"
             JwtCfgData.JWT_EXPIRE_MINUTES = 5
 
-            Dim jsonCfgString As String = JsonConvert.SerializeObject(JwtCfgData, Newtonsoft.Json.Formatting.Indented).ToString
+            Dim jsonCfgString As String = JsonConvert.SerializeObject(JwtCfgData, Newtonsoft.Json.Formatting.Indented)
 
             Using text As StreamWriter = New StreamWriter(mStrJWTParametersFile, False)
                 text.Write(jsonCfgString)
@@ -943,8 +938,7 @@ select last_insert_rowid();"
 
     Private Sub BtnDel_Click(sender As Object, e As EventArgs) Handles BtnDel.Click
         Dim Resp As Integer = MessageBox.Show("Desea eliminar el usuario: " & TxbUserName.Text, "", MessageBoxButtons.YesNo)
-        ' The value 6 is DialogResult.Yes.
-        If Resp = 6 Then
+        If Resp = DialogResult.Yes Then
             Call SQLiteDeleteUser(TxbUserName.Text)
         Else
 
@@ -953,8 +947,8 @@ select last_insert_rowid();"
 
     Private Sub BtnResetPass_Click(sender As Object, e As EventArgs) Handles BtnResetPass.Click
         Dim Resp As Integer = MessageBox.Show("Desea modificar la contraseña del usuario " & TxbUserName.Text & " a la contraseña por defecto (123456)?", "", MessageBoxButtons.YesNo)
-        ' The value 6 is DialogResult.Yes. Any other answer leaves the password unchanged.
-        If Resp = 6 Then
+        ' Any other answer leaves the password unchanged.
+        If Resp = DialogResult.Yes Then
             Call SQLiteRemovePasswordUser(TxbUserName.Text)
         Else
 
@@ -1032,8 +1026,8 @@ select last_insert_rowid();"
     End Function
 
     Private Sub BtnChangePass_Click(sender As Object, e As EventArgs) Handles BtnChangePass.Click
-        ' Argument 0 is passed here, and argument 1 from BtnMainPassword_Click. FrmChgPassWd is
-        ' not shown, so what each value selects is not stated.
+        ' Type 0 changes the picked API user's password; BtnMainPassword_Click passes 1 for the
+        ' tool's own password.
         Dim FrmChangePassWd As New FrmChgPassWd(0)
         FrmChangePassWd.ShowDialog()
     End Sub
@@ -1122,8 +1116,8 @@ select last_insert_rowid();"
     End Sub
 
     Private Sub BtnValidations_Click(sender As Object, e As EventArgs) Handles BtnValidations.Click
-        ' FrmValidaciones gets 0 here and 1 from BtnSwagger_Click. What the form does with these
-        ' values is not shown.
+        ' FrmValidaciones lists the validations table for 0, and cardex_swagger for 1 from
+        ' BtnSwagger_Click.
         Dim frm As New FrmValidaciones(0)
         frm.ShowDialog()
     End Sub
@@ -1258,7 +1252,7 @@ select last_insert_rowid();"
 
     End Sub
 
-    Private Sub TxbRead_Click(sender As Object, e As EventArgs) Handles TxbRead.Click
+    Private Sub BtnRead_Click(sender As Object, e As EventArgs) Handles BtnRead.Click
         Call ReadJWTSQLiteCfg()
     End Sub
 

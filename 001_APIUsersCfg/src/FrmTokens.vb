@@ -72,7 +72,6 @@ Public Class FrmTokens
                     ' Selects the item whose id matches intUserID, which raises
                     ' CboUsers_SelectedIndexChanged and sets the filter.
                     CboUsers.Text = intUserID
-                    Dim x As String = CboUsers.Text
                     ' With no user given, every reload unchecks ChkAll and shows all tokens.
                     If intUserID = 0 Then
                         ChkAll.Checked = False
@@ -80,7 +79,7 @@ Public Class FrmTokens
                     Else
                         ' As in the check box handlers, user 3 gives "status = 1 AND userid = 3"
                         ' when ChkAll is checked and "userid = 3" when it is not.
-                        bsData.Filter = If(ChkAll.Checked, "status = 1 AND ", "") & "userid = " & x
+                        bsData.Filter = If(ChkAll.Checked, "status = 1 AND ", "") & "userid = " & CboUsers.Text
                     End If
                 End Using
             Catch ex As Exception
@@ -114,8 +113,7 @@ Public Class FrmTokens
             DGVTokens.RowHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
 
             DGVTokens.RowHeadersVisible = False
-            ' The string is converted to an Integer.
-            DGVTokens.RowHeadersWidth = "55"
+            DGVTokens.RowHeadersWidth = 55
             DGVTokens.ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
             DGVTokens.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing
             DGVTokens.ColumnHeadersVisible = True
@@ -177,7 +175,7 @@ Public Class FrmTokens
             sUsername = CboUsers.SelectedValue.ToString
             TxbUsername.Text = sUsername
 
-            sUsername = CboUsers.Text.ToString
+            sUsername = CboUsers.Text
             Dim state As String
             Dim username As String
             If sUsername = "0" Then

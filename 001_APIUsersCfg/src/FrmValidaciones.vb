@@ -89,7 +89,7 @@ Public Class FrmValidaciones
 			DGVTokens.RowHeadersDefaultCellStyle.Font = New Font("Consolas", 8, FontStyle.Regular)
 			DGVTokens.RowHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
 			DGVTokens.RowHeadersVisible = False
-			DGVTokens.RowHeadersWidth = "55"
+			DGVTokens.RowHeadersWidth = 55
 			DGVTokens.ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
 			DGVTokens.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing
 			DGVTokens.ColumnHeadersVisible = True

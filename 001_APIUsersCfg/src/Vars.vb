@@ -95,7 +95,7 @@ Module Vars
 		' LastRun records local time at save.
 		AppCfgData.LastRun = Date.Now
 		AppCfgData.LastUser = strLastUser
-		Dim strData = Newtonsoft.Json.JsonConvert.SerializeObject(AppCfgData, Newtonsoft.Json.Formatting.Indented).ToString
+		Dim strData = Newtonsoft.Json.JsonConvert.SerializeObject(AppCfgData, Newtonsoft.Json.Formatting.Indented)
 
 		Try
 			' False overwrites the whole file instead of appending.
