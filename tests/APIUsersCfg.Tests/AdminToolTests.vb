@@ -2,7 +2,7 @@ Imports Newtonsoft.Json
 
 Public Class AdminToolTests
 
-    ' Job 1: first run writes the tool's settings; the login takes the default password.
+    ' First run writes the tool's settings; the login takes the default password.
     <Fact>
     Sub FirstRunWritesSettingsAndLoginTakesDefaultPassword()
         Directory.CreateDirectory(Path.GetDirectoryName(Vars.strCfgFile))
@@ -28,7 +28,7 @@ Public Class AdminToolTests
         Assert.Equal("otro", JsonConvert.DeserializeObject(Of CfgData)(File.ReadAllText(Vars.strCfgFile)).LastUser)
     End Sub
 
-    ' Job 2: reading an API folder creates Cfg, Data and every table that the forms read.
+    ' Reading an API folder creates Cfg, Data and every table that the forms read.
     <Fact>
     Sub ReadingApiFolderCreatesFoldersAndDatabase()
         Dim frm = OpenApiFolder()
@@ -43,7 +43,7 @@ Public Class AdminToolTests
         Assert.Equal(5, frm.CboRoles.Items.Count)
     End Sub
 
-    ' Job 3: "Nuevo..." writes the default JWT parameters.
+    ' "Nuevo..." writes the default JWT parameters.
     <Fact>
     Sub DefaultJwtParametersAreWritten()
         Dim frm = OpenApiFolder()
@@ -57,7 +57,7 @@ Public Class AdminToolTests
         Assert.False(frm.BtnDefaultJWT.Enabled)
     End Sub
 
-    ' Job 4: editing the JWT fields and flags, "G" and "Grabar"; the flags come back on reading.
+    ' Editing the JWT fields and flags, "G" and "Grabar"; the flags come back on reading.
     <Fact>
     Sub EditedJwtParametersAndFlagsAreSaved()
         Dim frm = OpenApiFolder(withJwt:=True)
@@ -88,7 +88,7 @@ Public Class AdminToolTests
         Assert.Equal(30, mIntMinutes)
     End Sub
 
-    ' Job 5: new, save, pick, update, reset password, delete and clear.
+    ' New, save, pick, update, reset password, delete and clear.
     <Fact>
     Sub ApiUsersAreSavedPickedUpdatedResetAndDeleted()
         Dim frm = OpenApiFolder()
@@ -144,7 +144,7 @@ Public Class AdminToolTests
         Assert.Equal({"9", "4", "3", "2", "1"}, ids)
     End Sub
 
-    ' Job 6: an API user's password (FrmChgPassWd type 0), with the checks that keep it.
+    ' An API user's password (FrmChgPassWd type 0), with the checks that keep it.
     <Fact>
     Sub ApiUserPasswordChangesOnlyWithMatchingEntries()
         Dim frm = OpenApiFolder()
@@ -190,7 +190,7 @@ Public Class AdminToolTests
         Assert.Equal(2, Vars.mFlgUser)
     End Sub
 
-    ' Job 7: the tool's own password (FrmChgPassWd type 1); the next login takes the new one.
+    ' The tool's own password (FrmChgPassWd type 1); the next login takes the new one.
     <Fact>
     Sub ToolPasswordChangeIsTakenByTheNextLogin()
         Dim frm = OpenApiFolder()
@@ -215,7 +215,7 @@ Public Class AdminToolTests
         Assert.Equal("clave9", Vars.mStrPassword)
     End Sub
 
-    ' Job 8: Swagger users: new, save, pick.
+    ' Swagger users: new, save, pick.
     <Fact>
     Sub SwaggerUsersAreSavedAndPicked()
         Dim frm = OpenApiFolder()
@@ -231,7 +231,7 @@ Public Class AdminToolTests
         Assert.StartsWith("Ultimo Acceso: ", frm.LblLastSwagger.Text)
     End Sub
 
-    ' Job 8: the Swagger users' buttons act on the picked row and on no other.
+    ' The Swagger users' buttons act on the picked row and on no other.
     <Fact>
     Sub SwaggerUserButtonsActOnThePickedRowOnly()
         Dim frm = OpenApiFolder()
@@ -274,7 +274,7 @@ Public Class AdminToolTests
         Assert.False(frm.BtnDelSwagger.Enabled)
     End Sub
 
-    ' Job 9: Swagger access control, models and document fields are saved into params and read back.
+    ' Swagger access control, models and document fields are saved into params and read back.
     <Fact>
     Sub SwaggerSettingsAreSavedAndReadBack()
         Dim frm = OpenApiFolder(withJwt:=True)
@@ -298,7 +298,7 @@ Public Class AdminToolTests
         Assert.True(mBolSwagAuth)
     End Sub
 
-    ' Job 10: the tokens viewer, per user and for all, its filters and the reset.
+    ' The tokens viewer, per user and for all, its filters and the reset.
     <Fact>
     Sub TokensViewerFiltersAndResets()
         Dim frm = OpenApiFolder()
@@ -348,7 +348,7 @@ Public Class AdminToolTests
         Assert.Equal(DateTimeKind.Unspecified, CDate(args.Value).Kind)
     End Sub
 
-    ' Job 11: the cardex viewers show the validations and cardex_swagger tables.
+    ' The cardex viewers show the validations and cardex_swagger tables.
     <Fact>
     Sub CardexViewersShowTheirTables()
         OpenApiFolder()
@@ -363,7 +363,7 @@ Public Class AdminToolTests
         Assert.Equal("docs", swagger.DGVTokens.Rows(0).Cells("username").Value)
     End Sub
 
-    ' Job 12: "Reiniciar IIS" runs iisreset, shows its output and closes after the countdown.
+    ' "Reiniciar IIS" runs iisreset, shows its output and closes after the countdown.
     <Fact>
     Sub IisResetOutputIsShownThenTheFormCloses()
         Dim dir = AppDomain.CurrentDomain.BaseDirectory

@@ -5,7 +5,7 @@ Imports Swagger.Net
 
 Public Class WebApiTests
 
-    ' Job 1: the API refuses to start without JWT_Parameters.json and reads it and params otherwise.
+    ' The API refuses to start without JWT_Parameters.json and reads it and params otherwise.
     <Fact>
     Sub StartRefusesWithoutJwtParametersAndReadsThemOtherwise()
         Dim host As New ApiHost(writeJwt:=False)
@@ -25,7 +25,7 @@ Public Class WebApiTests
         Assert.NotNull(config.Routes("DefaultApi"))
     End Sub
 
-    ' Job 2: POST /order answers and logs the signature, the request and the answer.
+    ' POST /order answers and logs the signature, the request and the answer.
     <Fact>
     Sub OrderAnswersAndLogs()
         Dim host As New ApiHost()
@@ -40,7 +40,7 @@ Public Class WebApiTests
         Assert.Contains("Recibido: ""tienda 7""", log)
     End Sub
 
-    ' Job 3: a valid bearer token passes and its claims are written to validations.
+    ' A valid bearer token passes and its claims are written to validations.
     <Fact>
     Sub ValidTokenPassesAndIsRecorded()
         Dim host As New ApiHost()
@@ -92,7 +92,7 @@ Public Class WebApiTests
         Assert.Equal("DEBUG MODE", Query("SELECT token FROM validations ORDER BY id DESC").Rows(0)(0))
     End Sub
 
-    ' Job 4: ValidateUser's branches.
+    ' ValidateUser's branches.
     <Fact>
     Sub ValidateUserTakesTheTokenOrTheUsersTable()
         Dim host As New ApiHost()
@@ -127,7 +127,7 @@ Public Class WebApiTests
         Assert.Equal(999, r.user.userid)
     End Sub
 
-    ' Job 5: the HTTPS-only attributes refuse plain http.
+    ' The HTTPS-only attributes refuse plain http.
     <Fact>
     Sub HttpsAttributesRefusePlainHttp()
         Dim host As New ApiHost()
@@ -141,7 +141,7 @@ Public Class WebApiTests
         Assert.Contains("HTTPS Required for this call.", r.Body)
     End Sub
 
-    ' Job 6: the Swagger document and page take the params' settings, the root URL and the filters.
+    ' The Swagger document and page take the params' settings, the root URL and the filters.
     <Fact>
     Sub SwaggerDocumentAndPageTakeTheParamsAndTheFilters()
         Dim host As New ApiHost()
@@ -169,7 +169,7 @@ SwaggerContactEmail = @p3, SwaggerTokenUrl = @p4, SwaggerDocumentTitle = @p5", "
         Assert.Contains("""defaultModelsExpandDepth"":-1", page)
     End Sub
 
-    ' Job 9: with swagAuth on, the Swagger pages ask for an active swagger user and each try is recorded.
+    ' With swagAuth on, the Swagger pages ask for an active swagger user and each try is recorded.
     <Fact>
     Sub SwaggerAccessControlAsksForAnActiveSwaggerUser()
         Dim host As New ApiHost()
@@ -213,7 +213,7 @@ SwaggerContactEmail = @p3, SwaggerTokenUrl = @p4, SwaggerDocumentTitle = @p5", "
         Assert.Equal("https://api.example.com", ComputeHostAsSeenByOriginalClient(request))
     End Sub
 
-    ' Job 7: the caller's address from the connection, or from the X-Forwarded-For of a proxy on this machine.
+    ' The caller's address from the connection, or from the X-Forwarded-For of a proxy on this machine.
     <Fact>
     Sub IpAddressComesFromForwardedForOrTheConnection()
         HttpContext.Current = New HttpContext(New Caller("10.1.2.3", Nothing))
@@ -245,7 +245,7 @@ SwaggerContactEmail = @p3, SwaggerTokenUrl = @p4, SwaggerDocumentTitle = @p5", "
         End Function
     End Class
 
-    ' Job 8: salted hashes are verified; a wrong password is not.
+    ' Salted hashes are verified; a wrong password is not.
     <Fact>
     Sub SimpleHashVerifiesOnlyTheRightPassword()
         Dim first = SimpleHash.ComputeHash("123456", "SHA256", Nothing)
