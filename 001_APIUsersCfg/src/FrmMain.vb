@@ -1030,6 +1030,7 @@ select last_insert_rowid();"
         ' tool's own password.
         Dim FrmChangePassWd As New FrmChgPassWd(0)
         FrmChangePassWd.ShowDialog()
+        FrmChangePassWd.Dispose()
     End Sub
     Sub UserLogin()
 
@@ -1053,6 +1054,7 @@ select last_insert_rowid();"
 
                 Dim frmLog As New FrmLogin()
                 frmLog.ShowDialog()
+                frmLog.Dispose()
 
                 ' If the login dialog closes without data, for example on cancel, the program ends
                 ' at once without counting an attempt.
@@ -1101,6 +1103,7 @@ select last_insert_rowid();"
     Private Sub BtnMainPassword_Click(sender As Object, e As EventArgs) Handles BtnMainPassword.Click
         Dim frm As New FrmChgPassWd(1)
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub BtnTokens_Click(sender As Object, e As EventArgs) Handles BtnTokens.Click
@@ -1108,11 +1111,13 @@ select last_insert_rowid();"
         ' BtnTokensAll_Click is used for all users.
         Dim frm As New FrmTokens(CInt(TxbUserID.Text))
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub BtnTokensAll_Click(sender As Object, e As EventArgs) Handles BtnTokensAll.Click
         Dim frm As New FrmTokens(0)
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub BtnValidations_Click(sender As Object, e As EventArgs) Handles BtnValidations.Click
@@ -1120,11 +1125,13 @@ select last_insert_rowid();"
         ' BtnSwagger_Click.
         Dim frm As New FrmValidaciones(0)
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub BtnSwagger_Click(sender As Object, e As EventArgs) Handles BtnSwagger.Click
         Dim frm As New FrmValidaciones(1)
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub BtnAddNewSwagger_Click(sender As Object, e As EventArgs) Handles BtnAddNewSwagger.Click
@@ -1201,6 +1208,7 @@ select last_insert_rowid();"
         Dim frm As New FrmChgPassWd(2, TxbUserIDSwagger.Text)
         frm.TxbCurrentUser.Text = TxbUserNameSwagger.Text
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub BtnClearSwagger_Click(sender As Object, e As EventArgs) Handles BtnClearSwagger.Click
@@ -1588,6 +1596,7 @@ select last_insert_rowid();"
     Private Sub BtnResetIIS_Click(sender As Object, e As EventArgs) Handles BtnResetIIS.Click
         Dim frm As New FrmIIS
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub DgvUsersSw_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DgvUsersSw.CellClick
